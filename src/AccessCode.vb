@@ -173,7 +173,7 @@ Module AccessCode
         GetLicenseExpireDate = Left(strUserName, InStr(1, strUserName, " "))
     End Function
     Public Function CurrentDateToPAFormat() As String
-        CurrentDateToPAFormat = Day(Now) & "." & Month(Now) & "." & Year(Now)
+        CurrentDateToPAFormat = DateAndTime.Day(Now) & "." & Month(Now) & "." & Year(Now)
     End Function
     Public Function PADateToLocalDateFormat(PA_Date As String) As Date
         PADateToLocalDateFormat = Nothing

@@ -502,7 +502,7 @@ L0:
             SetPrimaryKey = False
         End Try
     End Function
-    Public Function IsConnOpen(ByRef con As OleDbConnection) As Boolean
+    Public Function IsConnOpen(ByRef con As SqliteConnection) As Boolean
         On Error GoTo L0
 
         ' Any state other than Open returns False, the function's default.
@@ -542,7 +542,7 @@ L0:
             SelectFromPicklist = ""
             Dim DTPL As DataTable = Nothing
 
-            Using Frm = New Dialog1
+            Using Frm = New FrmSelectFromList
                 Frm.sPicklist = sPicklist
                 Frm.sTitle = sTitle
                 ' Returns "" on Cancel or on any error. The dialog is disposed when the Using

@@ -7,7 +7,7 @@ Public Class FrmFindByPartNumber
     ''' The connection string is built when the form is created, so strDBFilename must already hold
     ''' the database path before the form is constructed.
     ''' </summary>
-    Dim con2 As New OleDb.OleDbConnection("Provider=Microsoft.Jet.Oledb.4.0;Data Source=" & strDBFilename)
+    Dim con2 As New SqliteConnection("Data Source=" & strDBFilename)
     Dim dtblTblCollection As New DataTable("TblCollection")
     Dim dsetTblCollection As New DataSet
 
@@ -186,7 +186,7 @@ Public Class FrmFindByPartNumber
         ' because every query here returns only [Part Number].
         dtblTblCollection.Clear()
 
-        Dim dadptTblCollection As New System.Data.OleDb.OleDbDataAdapter(CStr(sQParts), con2)
+        Dim dadptTblCollection As New SqliteDataAdapter(CStr(sQParts), con2)
         dadptTblCollection.Fill(dtblTblCollection)
         ' bLoad is True only while the grid is being rebound.
         bLoad = True

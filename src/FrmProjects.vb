@@ -3,7 +3,7 @@
 ''' reads the project id from Cells(3).
 ''' </summary>
 Public Class FrmProjects
-    Private con1 As OleDb.OleDbConnection
+    Private con1 As SqliteConnection
     Private dtblProjectCollection As New DataTable("ProjectCollection")
     Private IDproject As Long
     ''' <summary>
@@ -16,7 +16,7 @@ Public Class FrmProjects
     Private Sub FrmProjects_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         bLoad = True
         strDBFilename = GetPASetting("DefaultDB")
-        con1 = New OleDb.OleDbConnection("Provider=Microsoft.Jet.Oledb.4.0;Data Source=" & strDBFilename)
+        con1 = New SqliteConnection("Data Source=" & strDBFilename)
         If FileOrFolderExists(strDBFilename) Then
             If Not SetDBConn(strDBFilename) Then
                 MsgBox("Could not establish a connection to '" & strDBFilename & "'. Please use Browse to select another database.")
@@ -68,7 +68,7 @@ Public Class FrmProjects
             Dim sql As String = "SELECT   tblProjects.ProjectName, tblProjects.ProjectVersion, tblProjects.LayoutFile, tblProjects.IDproj from tblProjects"
             If Not IsConnOpen(con1) Then con1.Open()
             dtblProjectCollection.Clear()
-            With New OleDb.OleDbDataAdapter(sql, con1)
+            With New SqliteDataAdapter(sql, con1)
                 .Fill(dtblProjectCollection)
             End With
             With DGVprojects
@@ -96,7 +96,7 @@ Public Class FrmProjects
             ' Parts are deleted before projects, so no part is left whose project is gone.
             Dim sqlstring As String = "delete from tblParts"
             If Not IsConnOpen(con1) Then con1.Open()
-            Dim cmd As New OleDb.OleDbCommand(sqlstring, con1)
+            Dim cmd As New SqliteCommand(sqlstring, con1)
             cmd.ExecuteNonQuery() 'delete parts of all projects
             sqlstring = "delete from tblProjects"
             cmd.CommandText = sqlstring
@@ -124,7 +124,7 @@ Public Class FrmProjects
                 Next rrow
             End With
             If Not IsConnOpen(con1) Then con1.Open()
-            Dim cmd As New OleDb.OleDbCommand, x As Integer
+            Dim cmd As New SqliteCommand, x As Integer
             cmd.Connection = con1
             For x = 0 To UBound(idsarray)
                 ' OleDb binds ? by position, so the one parameter serves both deletes. It is
@@ -223,7 +223,7 @@ Public Class FrmProjects
                     ' A column name cannot be a parameter, so it is spliced in brackets.
                     ' Parameters must be added in ? order: the value, then the id.
                     sqlstring = "update tblProjects set [" & colname & "] = ? where IDproj = ?"
-                    Dim cmd As New OleDb.OleDbCommand(sqlstring, con1)
+                    Dim cmd As New SqliteCommand(sqlstring, con1)
                     ' A cleared cell is stored as an empty string. Errors are swallowed, so a
                     ' failed update leaves the grid and the table different.
                     cmd.Parameters.AddWithValue("@vNew", If(vNew, ""))

@@ -4,8 +4,10 @@
 Public Class FrmSelectFromList
     Public sPicklist() As String
     Public sCand As String
+    Public sTitle As String
 
     Private Sub FrmSelectFromList_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        If Len(sTitle) > 0 Then Text = sTitle
         If IsNZ(sPicklist) Then
             With lsbPicklist
                 For i = 0 To UBound(sPicklist)
@@ -17,8 +19,9 @@ Public Class FrmSelectFromList
 
     Private Sub BtnOk_Click(sender As Object, e As EventArgs) Handles BtnOk.Click
         Try
-            ' With several items selected this takes only the first. Ok does not close the form.
+            ' With several items selected this takes only the first.
             sCand = lsbPicklist.SelectedItem
+            DialogResult = DialogResult.OK
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try

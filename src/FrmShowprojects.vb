@@ -4,7 +4,7 @@ Imports System.Data
 
 Public Class FrmShowprojects
     Dim dtblBomCollection As New DataTable("BomCollection")
-    Dim con1 As New OleDbConnection("Provider=Microsoft.Jet.Oledb.4.0;Data Source=" & strDBFilename)
+    Dim con1 As New SqliteConnection("Data Source=" & strDBFilename)
 
     Public bData As Boolean
     Public bShowpartlist, bShowbyDecal, bShowbyPartNumber As Boolean
@@ -84,7 +84,7 @@ Public Class FrmShowprojects
         ' Clear removes the old rows but keeps the columns, so Fill does not add to an earlier
         ' result.
         dtblBomCollection.Clear()
-        Dim dataReader As New OleDbDataAdapter(sQParts, con1)
+        Dim dataReader As New SqliteDataAdapter(sQParts, con1)
         ' OLE DB binds parameters by position, not by name, so this value fills the single "?" in
         ' the WHERE clause.
         If sSearchValue IsNot Nothing Then dataReader.SelectCommand.Parameters.AddWithValue("?", sSearchValue)

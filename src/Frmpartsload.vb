@@ -3,12 +3,12 @@ Public Class FrmPartsLoad
     Dim Ppcb As PowerPCB.Application = Nothing
     Dim sLayoutJob As String = Nothing
     Dim sLayoutJobFullpath As String = Nothing
-    Dim tblAdapterBC As New OleDb.OleDbDataAdapter()
+    Dim tblAdapterBC As New SqliteDataAdapter()
     ''' <summary>
     ''' This is built when the form is created, so it uses strDBFilename as it was then. A database
     ''' path picked later in FrmPartsLoad_Load does not reach this connection.
     ''' </summary>
-    Dim con1 As OleDb.OleDbConnection = New OleDb.OleDbConnection("Provider=Microsoft.Jet.Oledb.4.0;Data Source=" + common.strDBFilename)
+    Dim con1 As SqliteConnection = New SqliteConnection("Data Source=" + common.strDBFilename)
 
     Public bCallBy As Boolean
 
@@ -259,7 +259,7 @@ Public Class FrmPartsLoad
         Try
             Dim SQl_ As String
             SQl_ = "select * from tblProjects where IDproj = " & LngID
-            Dim ACmd As New OleDb.OleDbCommand
+            Dim ACmd As New SqliteCommand
             Dim ADRs As ADODB.Recordset
 
             If Not common.IsConnOpen(con1) Then con1.Open()  'open DB conn
@@ -416,11 +416,11 @@ Public Class FrmPartsLoad
             Dim dtMetrics As New DataTable("parts")
             Dim ds As New DataSet
             Dim SQl As String
-            Dim adapter As OleDb.OleDbDataAdapter
+            Dim adapter As SqliteDataAdapter
 
             ' This local connection hides the form's con1 and uses the current strDBFilename. Fill
             ' opens the closed connection and closes it again afterwards.
-            Dim con1 As System.Data.OleDb.OleDbConnection = New OleDb.OleDbConnection("Provider=Microsoft.Jet.Oledb.4.0;Data Source=" + common.strDBFilename)
+            Dim con1 As SqliteConnection = New SqliteConnection("Data Source=" + common.strDBFilename)
 
             If Len(sPnum) > 0 Then
                 ' OleDb parameters are positional, so the names "@Pnum" and "@Dec" below are
@@ -434,7 +434,7 @@ Public Class FrmPartsLoad
                 Me.Text = "Parts"
                 SQl = "select RefDes, [Part Number], Decal from tblParts where IDproj=" & LngID
             End If
-            adapter = New OleDb.OleDbDataAdapter(SQl, con1)
+            adapter = New SqliteDataAdapter(SQl, con1)
             If Len(sPnum) > 0 Then
                 adapter.SelectCommand.Parameters.AddWithValue("@Pnum", sPnum)
             ElseIf Len(sDec) > 0 Then

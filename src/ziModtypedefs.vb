@@ -430,7 +430,7 @@ L0:
     ''' lowering it below leaves the caller's string unchanged. bNonCaseSensitive is only read,
     ''' never written.
     ''' </summary>
-    Public Function IsInArray(ByVal sCand As String, ByRef sArr() As String, ByRef bNonCaseSensitive As Boolean) As Boolean
+    Public Function IsInArray(ByVal sCand As String, ByRef sArr() As String, Optional ByRef bNonCaseSensitive As Boolean = False) As Boolean
         Dim breturn As Boolean = False
         If IsNZ(sArr) = True Then
             Dim i As Long
