@@ -2,9 +2,6 @@
 ' exists here: the same classes and members that DxDBTweaker calls, over a SQLite file read
 ' through Mono.Data.Sqlite. The Jet SQL the program sends is run as Access would run it; only what
 ' SQLite does not take is translated (see Jet below).
-Imports System.Collections.Generic
-Imports System.Text.RegularExpressions
-Imports Mono.Data.Sqlite
 
 Namespace ADODB
 

@@ -2,9 +2,6 @@
 ' exists here: the tables, columns and primary keys of the SQLite file that an ADODB.Connection
 ' (ADODB.vb) has open, read and changed through Mono.Data.Sqlite. SQLite's own sqlite_* tables are
 ' left out, as Access's MSys tables are the engine's.
-Imports System.Collections.Generic
-Imports System.Text.RegularExpressions
-Imports Mono.Data.Sqlite
 
 Namespace ADOX
 

@@ -1,7 +1,6 @@
 ' Plain stand-in for Microsoft Excel, a host program that does not exist here: workbooks of
 ' worksheets whose cells are kept and written, each sheet to a CSV file whose path is printed, so
 ' that what the program put there can be read.
-Imports System.Collections.Generic
 
 Namespace Excel
 

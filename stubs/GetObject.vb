@@ -2,7 +2,6 @@
 ' (GetObject(, "X.Y")) never works here (error 429). This module lies in the global namespace, so
 ' the program's unqualified GetObject calls reach it first. A stand-in host (PADS, Excel) counts as
 ' running once it is made.
-Imports System.Collections.Generic
 
 Public Module RunningObjects
     Friend Running As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)

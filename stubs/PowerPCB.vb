@@ -1,7 +1,6 @@
 ' Plain stand-in for PADS Layout (PowerPCB), a CAD host that does not exist here: the open layout's
 ' name, components and assembly options. Made with a layout, it counts as the running PADS, as a
 ' started PADS would for GetObject; Quit ends that.
-Imports System.Collections.Generic
 
 Namespace PowerPCB
 
