@@ -1564,8 +1564,20 @@ Public Class FrmMain
             End With
         End If
     End Sub
+    ''' <summary>
+    ''' The Add field dialog, filled as Open Add field dialog fills it, adds the field with its type
+    ''' to every shown table that lacks it.
+    ''' </summary>
     Private Sub UpdateToAllTablesToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles UpdateToAllTablesToolStripMenuItem.Click
-        MsgBox("all tables...")
+        Dim sel As FieldTableCollection = sAttrsTableSpesific(lstTableSpesificAttributes.SelectedIndices(0))
+        Dim i As Integer
+        OpenAddDialogToolStripMenuItem_Click(sender, e)
+        With frmAddNewField.lsbTables
+            For i = 0 To .Items.Count - 1
+                .SetSelected(i, Not IsInArray(.Items(i), sel.sTableNames))
+            Next
+        End With
+        frmAddNewField.btnAddCommon.PerformClick()
     End Sub
     Private Sub SetAsUniqueGlobalFieldToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SetAsUniqueGlobalFieldToolStripMenuItem.Click
         Dim sSellist As String = lstCommon.SelectedItems.Item(0).Text

@@ -24,20 +24,20 @@ Public Class frmAddNewField
             ' bSelectedTables is set by the caller before the form is shown, and closing the form
             ' resets it to False.
             If Not bSelectedTables Then
-                ' Only tables whose stored key is empty or "No Key" get the column. Tables with a
-                ' primary key are left alone.
+                ' Every shown table gets the column. Only a Primary Key column leaves out the tables
+                ' whose stored key is set (not empty or "No Key").
                 For i = 0 To UBound(common.sTblsToShow)
                     Dim sTblNm As String = common.sTblsToShow(i).s1
                     Dim hasPk As Boolean = IsPrimaryKeyInTable(sTblNm)
 
                     'if has no PromKey add only this one only in spesific table, or has PK but is the same as the common column name
-                    If hasPk = False Then
+                    If hasPk = False Or sType <> "Primary Key" Then
                         If FrmMain.IsFieldInTable(sTblNm, sNewField, sDiscardedTable) = False Then 'the new field not exists in table
                             sNewFld = sNewField
                         Else 'the new field exists in table
                             sNewFld = FindNameForPrimaryKey()  'sets a new name for the primary key adding a number at the end of the "ID" column name
                         End If
-                        sSql = SetSql(sTblNm, sNewField, sType) 'set SQL to add new common attribute to every table
+                        sSql = SetSql(sTblNm, sNewFld, sType) 'set SQL to add new common attribute to every table
                         ' Each table gets its own ALTER statement. If one fails, the loop stops,
                         ' the tables already altered keep the column, and ReadData and the
                         ' completion message are skipped.
@@ -144,6 +144,7 @@ Public Class frmAddNewField
 
         If isZtests.IsNZ3col(common.sTblsToShow) Then
             With lsbTables
+                .Items.Clear()
                 For i = 0 To UBound(common.sTblsToShow)
                     .Items.Add(common.sTblsToShow(i).s1)
                 Next i

@@ -52,7 +52,12 @@ Public MustInherit Class DatabookTest
     Implements IDisposable
     Protected sDb As String
 
+    ''' <summary>
+    ''' The tests run in a folder of their own: the program takes its first command-line argument,
+    ''' here the runner's "Tests.dll", as a database when such a file is found.
+    ''' </summary>
     Protected Sub New()
+        Environment.CurrentDirectory = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))).FullName
         Dialogs.Reset()
         SavePASetting("UserName", "")
         SavePASetting("AccessCode", "")
@@ -72,7 +77,7 @@ Public MustInherit Class DatabookTest
     ''' Three tables with a Part Number: Resistor and Capacitor with an integer key, Audio without.
     ''' </summary>
     Protected Function MakeDatabook(Optional ByVal sMoreSql As String = "") As String
-        sDb = IO.Path.Combine(IO.Path.GetTempPath(), "databook" & Guid.NewGuid().ToString("N") & ".mdb")
+        sDb = IO.Path.Combine(Environment.CurrentDirectory, "databook.mdb")
         Using cn As New SqliteConnection("Data Source=" & sDb)
             cn.Open()
             Using cmd As New SqliteCommand("CREATE TABLE Resistor (ID INTEGER PRIMARY KEY, [Part Number] TEXT (40), PKG_TYPE TEXT (40), Value DOUBLE);" &
@@ -104,6 +109,15 @@ Public MustInherit Class DatabookTest
             End Using
             Return String.Join(";", sRows)
         End Using
+    End Function
+
+    Protected Sub Pick(ByVal lst As ListView, ByVal sText As String)
+        lst.SelectedItems.Clear()
+        lst.Items.Cast(Of ListViewItem).First(Function(i) i.Text = sText).Selected = True
+    End Sub
+
+    Protected Function Texts(ByVal lst As ListView) As String()
+        Return lst.Items.Cast(Of ListViewItem).Select(Function(i) String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text))).ToArray()
     End Function
 
     Friend ReadOnly Property Forms As Global.DxDBTweaker.My.MyProject.MyForms
