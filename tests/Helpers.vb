@@ -33,9 +33,11 @@ Public Module Dialogs
                 Said.Add(String.Join(" ", frm.Controls.OfType(Of Label).Select(Function(l) l.Text)))
             End If
             Dim sAnswer As String = If(Answers.Count > 0, Answers.Dequeue(), "OK")
-            If sAnswer.StartsWith("=") AndAlso txb IsNot Nothing Then
-                txb.Text = sAnswer.Substring(1)
-                sAnswer = "OK"
+            If sAnswer.StartsWith("=") Then
+                ' An input box's text box, or a file dialog's file name box.
+                Dim box As Control = If(CType(txb, Control), frm.Controls.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown))
+                box.Text = sAnswer.Substring(1)
+                sAnswer = CType(frm.AcceptButton, Button).Text
             End If
             Dim btn As Button = frm.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = sAnswer)
             If btn Is Nothing Then btn = frm.Controls.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Cancel")

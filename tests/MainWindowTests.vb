@@ -36,6 +36,20 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub BrowseOpensTheDatabaseAndSavesItAsDefault()
+        MakeDatabook()
+        SavePASetting("DefaultDB", "")
+        strDBFilename = Nothing
+        frm = Forms.FrmMain
+        frm.Visible = True
+        Assert.Equal(0, frm.lstTables.Items.Count)
+        Dialogs.Answer("=" & sDb)
+        frm.btnBrowseDB.PerformClick()
+        Assert.Equal(sDb, GetPASetting("DefaultDB"))
+        Assert.Equal(3, frm.lstTables.Items.Count)
+    End Sub
+
+    <Fact>
     Public Sub SelectingATableShowsItsKeyAndFieldsAndAFieldSelectsItsTables()
         Open()
         Pick(frm.lstTables, "Resistor")
