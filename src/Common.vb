@@ -927,17 +927,17 @@ L1:
         Try
             DeleteThisFile(sIniFilenameDB)
 
-            If isZtests.IsNZIni(IniContents) Then
-                For i = 0 To IniContents.Length - 1
+            If isZtests.IsNZIni(IniContentsDB) Then
+                For i = 0 To IniContentsDB.Length - 1
 
-                    sArrayIni(iPtr) = "[" & IniContents(i).sSection & "]"
+                    sArrayIni(iPtr) = "[" & IniContentsDB(i).sSection & "]"
                     iPtr += 1
 
 
-                    If isZtests.IsNZ(IniContents(i).sValues) Then
+                    If isZtests.IsNZ(IniContentsDB(i).sValues) Then
 
-                        For j = 0 To UBound(IniContents(i).sValues)
-                            sArrayIni(iPtr) = IniContents(i).sValues(j)
+                        For j = 0 To UBound(IniContentsDB(i).sValues)
+                            sArrayIni(iPtr) = IniContentsDB(i).sValues(j)
                             iPtr += 1
                         Next
                     End If
@@ -1138,8 +1138,7 @@ L1:
                 For i = 0 To UBound(IniC)
                     If IniC(i).sSection = sSection Then
                         If isZtests.IsNZ(IniC(i).sValues) Then
-                            ' Loops by iValCnt, so iValCnt must match the length of sValues.
-                            For j = 0 To IniC(i).iValCnt - 1
+                            For j = 0 To UBound(IniC(i).sValues)
                                 If sRemove <> IniC(i).sValues(j) Then
                                     AppendToArray(sRemoveArr, IniC(i).sValues(j))
                                 Else
@@ -1872,7 +1871,7 @@ fail:
             If Len(sFullpath) > 0 Then
                 i = Len(sFullpath)
 
-                While Not Mid(sFullpath, i, 1) = "\" And i > 0
+                While i > 0 AndAlso Not Mid(sFullpath, i, 1) = "\"
                     i = i - 1
                 End While
 

@@ -855,7 +855,7 @@ Public Class FrmMain
         sCand = lstTables.SelectedItems.Item(0).SubItems(0).Text
         If Len(sCand) > 0 Then
             AppendToArray(sIgnoredTables, sCand)
-            AddToINI(IniContents, sCand, IniSections.IgnoredTables.ToString)
+            AddToINI(IniContentsDB, sCand, IniSections.IgnoredTables.ToString)
 
             SaveToIniDB()
             RemoveFromsTblsToShow(sCand)
@@ -907,13 +907,13 @@ Public Class FrmMain
                 End If
             End If
         Next
-        If IsNZIni(IniContents) Then
-            For i = 0 To UBound(IniContents)
-                If IniContents(i).sSection = IniSections.IgnoredTables.ToString Then
-                    IniContents(i).sValues = sIgnoredTables
+        If IsNZIni(IniContentsDB) Then
+            For i = 0 To UBound(IniContentsDB)
+                If IniContentsDB(i).sSection = IniSections.IgnoredTables.ToString Then
+                    IniContentsDB(i).sValues = sIgnoredTables
                     ' k is the count from the last removal pass and becomes the stored value
                     ' count.
-                    IniContents(i).iValCnt = k
+                    IniContentsDB(i).iValCnt = k
                     Exit For
                 End If
             Next
@@ -1063,7 +1063,7 @@ Public Class FrmMain
             End If
 
             For i = 0 To iAttrsVsTables - 1
-                resArr(i) = sAttrsVsTables(i).sFieldName & ";" & sAttrsVsTables(i).sFieldType & ";" & sAttrsVsTables(j).sFieldType
+                resArr(i) = sAttrsVsTables(i).sFieldName & ";" & sAttrsVsTables(i).sFieldType & ";" & sAttrsVsTables(i).sFieldType
             Next
             If IsNZFieldTable(sAttrsTableSpesific) Then
                 resArr(i) = "[tablespesific]"

@@ -63,7 +63,7 @@ Public Class FrmSettingsChecks
             sDecalField = TxbDecalField.Text
 
             Dim sTmpAr() As String
-            sTmpAr = PickValuesBySectionFrInidata(IniContents, "IgnoredTables")
+            sTmpAr = PickValuesBySectionFrInidata(IniContentsDB, "IgnoredTables")
 
             If IsNZ(sTmpAr) Then
 
