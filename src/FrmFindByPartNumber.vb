@@ -123,7 +123,7 @@ Public Class FrmFindByPartNumber
             sQTables = ""
             Dim sTbls() As String
             sTbls = Nothing
-            ShowInDgv1("select  [Part Number] from tblProjects  where [Part Number] like 'ei o'")
+            ShowInDgv1("select  [Part Number] from tblIndex  where [Part Number] like 'ei o'")
 
             Select Case iFilterpos
                 Case 0
@@ -244,7 +244,13 @@ Public Class FrmFindByPartNumber
     End Sub
 
     Private Sub BtnShowProjects_Click(sender As Object, e As EventArgs) Handles BtnShowProjects.Click
-
+        FrmShowprojects.bShowpartlist = True
+        FrmShowprojects.Visible = True
+        If RBPartnumber.Checked Then
+            FrmShowprojects.ShowprojectsWithpart(TxbSearch.Text)
+        Else
+            FrmShowprojects.ShowprojectsWithDecal(TxbSearch.Text)
+        End If
     End Sub
 
 

@@ -127,9 +127,7 @@ Public Class FrmShowprojects
     Private Sub DgvProjectlist_CellEnter(sender As Object, e As DataGridViewCellEventArgs) Handles DgvProjectlist.CellEnter
         Try
             If bShowpartlist Then
-                ' With no selected row, SelectedRows(0) throws and the catch below shows the
-                ' message.
-                Dim lngIDnum As Long = ReadIDFromRow(DgvProjectlist.SelectedRows(0))
+                Dim lngIDnum As Long = ReadIDFromRow(DgvProjectlist.Rows(e.RowIndex))
                 FrmPartsLoad.bCallBy = True
                 FrmPartsLoad.Visible = True
                 ' The decal search is checked first, so if both search strings were ever set on

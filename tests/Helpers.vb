@@ -55,6 +55,15 @@ Public MustInherit Class DatabookTest
     Protected sDb As String
 
     ''' <summary>
+    ''' Two loaded projects and their parts, as Load Parts from Layout writes them.
+    ''' </summary>
+    Protected Const ProjectsSql As String =
+        "CREATE TABLE tblProjects (IDproj INTEGER PRIMARY KEY AUTOINCREMENT, LayoutFile Text (100), VariantName Text (100), ProjectName Text (100), ProjectVersion text (40));" &
+        "CREATE TABLE tblParts (IDpart INTEGER PRIMARY KEY AUTOINCREMENT, IDproj long, RefDes Text (10), [Part Number] Text (40), Decal text (40));" &
+        "INSERT INTO tblProjects VALUES (1, 'BRD33.pcb', '', 'BRD33', 'A'), (2, 'BRD40.pcb', '', 'BRD40', 'B');" &
+        "INSERT INTO tblParts (IDproj, RefDes, [Part Number], Decal) VALUES (1, 'R1', 'R-10K', 'R0603'), (1, 'C1', 'C-10N', 'C0603'), (2, 'R1', 'R-1K', 'R0402');"
+
+    ''' <summary>
     ''' The tests run in a folder of their own: the program takes its first command-line argument,
     ''' here the runner's "Tests.dll", as a database when such a file is found.
     ''' </summary>
@@ -116,6 +125,13 @@ Public MustInherit Class DatabookTest
     Protected Sub Pick(ByVal lst As ListView, ByVal sText As String)
         lst.SelectedItems.Clear()
         lst.Items.Cast(Of ListViewItem).First(Function(i) i.Text = sText).Selected = True
+    End Sub
+
+    ''' <summary>
+    ''' A click on a control that has no PerformClick, such as a label.
+    ''' </summary>
+    Protected Sub Click(ByVal ctl As Control)
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ctl, {EventArgs.Empty})
     End Sub
 
     Protected Function Texts(ByVal lst As ListView) As String()
