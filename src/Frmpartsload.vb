@@ -144,9 +144,9 @@ Public Class FrmPartsLoad
                     ' option.
                     If Stmp <> "BaseOption" And Len(Stmp) > 0 Then
                         AssVars(VarCtr).SVariantName = Stmp
-                        ' IVarID keeps the 0-based loop position. CollectLayoutVariants passes it
+                        ' IVarID keeps the option's position, which CollectLayoutVariants passes
                         ' straight to AssemblyOptions.Item.
-                        AssVars(VarCtr).IVarID = ctr
+                        AssVars(VarCtr).IVarID = ctr + 1
                         VarCtr = VarCtr + 1
                     End If
                 Next
@@ -204,6 +204,8 @@ Public Class FrmPartsLoad
                     If Not CheckAndAddproject(sProjectname, sRev, sJobname, AssVars(VarCtr).SVariantName, LngID2) Then
                         Exit Sub
                     End If
+                    ' A variant that leaves out or substitutes nothing has its row and no parts.
+                    If Not isZtests.IsNZAssemblyVariantPart(AssVars(VarCtr).VariantParts) Then Continue For
                     For NrOfVariants = 0 To UBound(AssVars(VarCtr).VariantParts)
                         If Len(AssVars(VarCtr).VariantParts(NrOfVariants).sSubstitute) > 0 Then
                             Sql = "insert into tblParts (IDproj,RefDes,[Part Number]) Values (" & LngID2 & " , ? , ?)"
@@ -583,7 +585,7 @@ Public Class FrmPartsLoad
                 MsgBox("Warning, project with the same name and version exists. Reloading will overwrite data.")
             Else
                 'clear Dgrid
-                DataGridView1.DataSource = ""
+                DataGridView1.DataSource = Nothing
             End If
 
         End If
@@ -600,13 +602,14 @@ Public Class FrmPartsLoad
         Dim iRecCount As Integer
 
         Try
+            ' Each assembly variant has a row of its own; the base design's variant name is empty.
             If Len(Sprojectver) > 0 Then
-                Sql = "select * from tblProjects where ProjectName like ? and ProjectVersion like ? "
-                sParams = {Sproject, Sprojectver}
+                Sql = "select * from tblProjects where ProjectName like ? and ProjectVersion like ? and VariantName like ? "
+                sParams = {Sproject, Sprojectver, SvariantNm}
             Else
                 ' Without a revision, any row with this name matches, whatever its ProjectVersion.
-                Sql = "select * from tblProjects where ProjectName like ? "
-                sParams = {Sproject}
+                Sql = "select * from tblProjects where ProjectName like ? and VariantName like ? "
+                sParams = {Sproject, SvariantNm}
             End If
 
             With adoRS

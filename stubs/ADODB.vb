@@ -175,9 +175,10 @@ Namespace ADODB
             Dim sSql As String
             Dim oParams As List(Of Parameter) = Nothing
             If TypeOf Source Is Command Then
-                sSql = Source.CommandText
-                oParams = Source.Parameters.Items
-                oConn = Source.ActiveConnection
+                Dim cmd As Command = Source
+                sSql = cmd.CommandText
+                oParams = cmd.Parameters.Items
+                oConn = cmd.ActiveConnection
             Else
                 sSql = CStr(Source)
                 oConn = ActiveConnection

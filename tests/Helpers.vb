@@ -39,8 +39,12 @@ Public Module Dialogs
                 box.Text = sAnswer.Substring(1)
                 sAnswer = CType(frm.AcceptButton, Button).Text
             End If
+            ' An answer the box does not offer is noted, and the box is cancelled.
             Dim btn As Button = frm.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = sAnswer)
-            If btn Is Nothing Then btn = frm.Controls.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Cancel")
+            If btn Is Nothing Then
+                Said.Add("(no " & sAnswer & ")")
+                btn = frm.Controls.OfType(Of Button).First(Function(b) {"Cancel", "No", "OK"}.Contains(b.Text.Replace("&", "")))
+            End If
             btn.PerformClick()
         Next
     End Sub
