@@ -2072,6 +2072,29 @@ L0:
             CheckUnique = Nothing
         End Try
     End Function
+    ''' <summary>
+    ''' Reads the filled "~TMPtw_" table of a Global unique field: each value that stands more than
+    ''' once in it gives one "table:field:value" entry for each table that holds it.
+    ''' </summary>
+    Public Function CheckUniqueGlobal(ByRef sTmpTableNm As String, ByRef sFieldNm As String) As String()
+        Try
+            Dim rset As Recordset = New Recordset, sA() As String = Nothing
+
+            rset.Open("SELECT DISTINCT SourceTableNm, FieldNm FROM [" & sTmpTableNm & "] WHERE FieldNm IN " &
+                      "(SELECT FieldNm FROM [" & sTmpTableNm & "] GROUP BY FieldNm HAVING Count(FieldNm) > 1) ORDER BY FieldNm, SourceTableNm",
+                      paDBconn, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockReadOnly)
+            Do Until rset.EOF
+                AppendToArray(sA, rset.Fields(0).Value & ":" & sFieldNm & ":" & rset.Fields(1).Value)
+                rset.MoveNext()
+            Loop
+            rset.Close()
+
+            CheckUniqueGlobal = sA
+        Catch ex As Exception
+            MsgBox(ex.Message)
+            CheckUniqueGlobal = Nothing
+        End Try
+    End Function
     Public Function ShowReportInExcel(ByRef sReport() As String) As Boolean
         Try
             Dim wb As Object, ws As Object, sA() As String
@@ -2084,7 +2107,9 @@ L0:
 
             wb = Excel.workbooks.add
 
-            ws = Excel.ActiveWorkbook.Worksheets("Report")
+            ' A new workbook's first sheet takes the report.
+            ws = wb.Worksheets(1)
+            ws.Name = "Report"
 
             With ws
                 .Columns("A").ColumnWidth = 30

@@ -215,7 +215,7 @@ Public Class FrmSettingsChecks
                     Next
 
                     sUnique(0) = sAppliesTo(j)
-                    sUnq = CheckUnique(sUnique)
+                    sUnq = CheckUniqueGlobal(sTmpTableNm, sAppliesTo(j))
                     ' Results for all fields accumulate in sDupl, so one report covers every
                     ' globally unique field.
                     If IsNZ(sUnq) Then AppendArrayToArray(sDupl, sUnq)
@@ -318,7 +318,7 @@ Public Class FrmSettingsChecks
                     Next
 
                     sUnique(0) = sAppliesTo(j)
-                    sUnq = CheckUnique(sUnique)
+                    sUnq = CheckUniqueGlobal(sTmpTableNm, sAppliesTo(j))
                     If IsNZ(sUnq) Then AppendArrayToArray(sDupl, sUnq)
 
                 Next
