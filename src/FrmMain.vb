@@ -1029,7 +1029,7 @@ Public Class FrmMain
         ReDim Preserve sCand(iCnt - 1)
     End Sub
     Private Sub BtnEditTable_Click(sender As Object, e As EventArgs) Handles btnEditTable.Click
-
+        OpenFindAndEdit()
     End Sub
     Private Sub FrmMain_Closed(sender As Object, e As EventArgs) Handles Me.Closed
         ' The settings for this database are written before the connection is dropped.
@@ -1146,6 +1146,7 @@ Public Class FrmMain
                 End With
                 sCand = lstTables.SelectedItems.Item(0).SubItems(0).Text
                 lblSelectedTbl.Text = sCand
+                btnEditTable.Enabled = True
                 If Len(sCand) > 0 Then
                     HighlightProperties(sCand)
                 End If
