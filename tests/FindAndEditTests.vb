@@ -11,9 +11,6 @@ Public Class FindAndEditTests
         Forms.FrmMain.Visible = True
     End Sub
 
-    Private Function Rows() As String()
-        Return frm.DgvRows.Rows.Cast(Of DataGridViewRow).Select(Function(r) String.Join("|", r.Cells.Cast(Of DataGridViewCell).Select(Function(c) Convert.ToString(c.Value)))).Where(Function(s) s.Trim("|"c) <> "").ToArray()
-    End Function
 
     <Fact>
     Public Sub TableMenuOpensFindAndEditThatFindsEditsAndShowsAffectedProjects()
@@ -24,11 +21,11 @@ Public Class FindAndEditTests
         Assert.Equal("Resistor", frm.lsbTables.SelectedItem)
         frm.TxbSearch.Text = "10K"
         frm.BtnFind.PerformClick()
-        Assert.Equal({"1|R-10K|R0603|10000"}, Rows())
+        Assert.Equal({"1|R-10K|R0603|10000"}, Cells(frm.DgvRows))
         frm.RbDecal.Checked = True
         frm.TxbSearch.Text = "R0402"
         frm.BtnFind.PerformClick()
-        Assert.Equal({"2|R-1K|R0402|1000"}, Rows())
+        Assert.Equal({"2|R-1K|R0402|1000"}, Cells(frm.DgvRows))
         With frm.DgvRows
             .CurrentCell = .Rows(0).Cells(3)
             .BeginEdit(True)
@@ -67,7 +64,7 @@ Public Class FindAndEditTests
         Assert.Equal("No primary key: editing not possible.", frm.Label1.Text)
         frm.TxbSearch.Text = "XYZ"
         frm.BtnFind.PerformClick()
-        Assert.Empty(Rows())
+        Assert.Empty(Cells(frm.DgvRows))
     End Sub
 
     <Fact>

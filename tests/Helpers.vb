@@ -138,6 +138,13 @@ Public MustInherit Class DatabookTest
         GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ctl, {EventArgs.Empty})
     End Sub
 
+    ''' <summary>
+    ''' The grid's rows, visible cells joined; the empty new row is left out.
+    ''' </summary>
+    Protected Function Cells(ByVal dgv As DataGridView) As String()
+        Return dgv.Rows.Cast(Of DataGridViewRow).Select(Function(r) String.Join("|", r.Cells.Cast(Of DataGridViewCell).Where(Function(c) c.Visible).Select(Function(c) Convert.ToString(c.Value)))).Where(Function(s) s.Trim("|"c) <> "").ToArray()
+    End Function
+
     Protected Function Texts(ByVal lst As ListView) As String()
         Return lst.Items.Cast(Of ListViewItem).Select(Function(i) String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text))).ToArray()
     End Function

@@ -9,9 +9,6 @@ Public Class ProjectTests
         SetDBConn(sDb)
     End Sub
 
-    Private Function Cells(ByVal dgv As DataGridView) As String()
-        Return dgv.Rows.Cast(Of DataGridViewRow).Select(Function(r) String.Join("|", r.Cells.Cast(Of DataGridViewCell).Where(Function(c) c.Visible).Select(Function(c) Convert.ToString(c.Value)))).Where(Function(s) s.Trim("|"c) <> "").ToArray()
-    End Function
 
     <Fact>
     Public Sub ProjectsWindowListsEditsAndShowsPartsOfAProject()
@@ -75,8 +72,10 @@ Public Class ProjectTests
         Dim frm As FrmFindByPartNumber = Forms.FrmFindByPartNumber
         frm.Visible = True
         Assert.Equal("4", Query("SELECT count(*) FROM tblIndex"))
-        frm.BtnIDXcount.PerformClick()
+        frm.BtnRebuild.PerformClick()
         Assert.Equal("4 records found in the index table." & vbCrLf & "4 records found in Databook tables.", Said.Last())
+        frm.BtnIDXcount.PerformClick()
+        Assert.Equal(Said(0), Said.Last())
         frm.TxbSearch.Text = "10"
         frm.BtnFind.PerformClick()
         Assert.Equal({"Capacitor", "Resistor"}, frm.ListBox1.Items.Cast(Of String).OrderBy(Function(s) s))

@@ -28,6 +28,18 @@ Public Class SettingsFileTests
         Return IO.File.ReadAllText(IO.Path.ChangeExtension(sDb, ".twini")).Trim().Replace(vbCrLf, "/")
     End Function
 
+    ''' <summary>
+    ''' Audio ignored, Part Number Global unique, PKG_TYPE Local unique.
+    ''' </summary>
+    Private Sub SetRules()
+        Pick(frm.lstTables, "Audio")
+        frm.AddToIgnoredTablesToolStripMenuItem.PerformClick()
+        Pick(frm.lstCommon, "Part Number")
+        frm.SetAsUniqueGlobalFieldToolStripMenuItem.PerformClick()
+        Pick(frm.lstCommon, "PKG_TYPE")
+        frm.SetAsLocalUniqueFieldToolStripMenuItem.PerformClick()
+    End Sub
+
     <Fact>
     Public Sub IgnoredTablesAreKeptInTheTwiniAndStillIgnoredAfterARestart()
         Pick(frm.lstTables, "Audio")
@@ -47,12 +59,7 @@ Public Class SettingsFileTests
 
     <Fact>
     Public Sub UniqueRulesColourTheirRowsAndAreKeptBesideTheIgnoredTables()
-        Pick(frm.lstTables, "Audio")
-        frm.AddToIgnoredTablesToolStripMenuItem.PerformClick()
-        Pick(frm.lstCommon, "Part Number")
-        frm.SetAsUniqueGlobalFieldToolStripMenuItem.PerformClick()
-        Pick(frm.lstCommon, "PKG_TYPE")
-        frm.SetAsLocalUniqueFieldToolStripMenuItem.PerformClick()
+        SetRules()
         Pick(frm.lstTableSpesificAttributes, "Voltage")
         frm.SetAsLocalUniqueFieldToolStripMenuItem1.PerformClick()
         Assert.Equal("[IgnoredTables]/Audio/[UniqueGlobal]/Part Number/[Unique]/PKG_TYPE/Voltage", Twini())
@@ -84,12 +91,7 @@ Public Class SettingsFileTests
 
     <Fact>
     Public Sub SettingsAreSavedAtOnceAndShownAgainWithTheDatabaseRules()
-        Pick(frm.lstTables, "Audio")
-        frm.AddToIgnoredTablesToolStripMenuItem.PerformClick()
-        Pick(frm.lstCommon, "Part Number")
-        frm.SetAsUniqueGlobalFieldToolStripMenuItem.PerformClick()
-        Pick(frm.lstCommon, "PKG_TYPE")
-        frm.SetAsLocalUniqueFieldToolStripMenuItem.PerformClick()
+        SetRules()
         frm.SettingsToolStripMenuItem.PerformClick()
         With Forms.FrmSettingsChecks
             Assert.Equal({"Audio"}, Texts(.lstIgnoredtbls))
