@@ -52,6 +52,7 @@ Public Class PartsLoadTests
     <Fact>
     Public Sub LoadingAgainAsksToOverwrite()
         Dim pads = RunPads()
+        frm.TxbProjectver.Text = "A"
         frm.BtnLoad.PerformClick()
         Said.Clear()
         Dialogs.Answer("OK", "No")
@@ -61,7 +62,7 @@ Public Class PartsLoadTests
         frm.BtnLoad.PerformClick()
         pads.Quit()
         Assert.Equal("Project parts loading completed.", Said.Last())
-        Assert.Equal("3|BRD33|;4|BRD33|Alt1", Query("SELECT IDproj, ProjectName, VariantName FROM tblProjects"))
+        Assert.Equal("3|BRD33|A|;4|BRD33|A|Alt1", Query("SELECT IDproj, ProjectName, ProjectVersion, VariantName FROM tblProjects"))
     End Sub
 
     <Fact>
