@@ -236,7 +236,7 @@ Namespace ADODB
         Public Sub AddNew()
             Jet.Run(oConn, "INSERT INTO " & sTable & " DEFAULT VALUES", Nothing)
             lNewRowId = CLng(Jet.Command(oConn, "SELECT last_insert_rowid()", Nothing).ExecuteScalar())
-            Using rdr As SqliteDataReader = Jet.Command(oConn, "SELECT * FROM " & sTable & " WHERE rowid = " & lNewRowId, Nothing).ExecuteReader()
+            Using rdr As SqliteDataReader = Jet.Command(oConn, "SELECT * FROM " & sTable & " WHERE rowid = ?", New List(Of Parameter) From {New Parameter With {.Value = lNewRowId}}).ExecuteReader()
                 rdr.Read()
                 Dim row(rdr.FieldCount - 1) As Object
                 rdr.GetValues(row)
@@ -254,7 +254,8 @@ Namespace ADODB
                 oParams.Add(New Parameter With {.Value = Rows(iPos)(i)})
             Next
             If sSet.Count > 0 Then
-                Jet.Run(oConn, "UPDATE " & sTable & " SET " & String.Join(", ", sSet) & " WHERE rowid = " & lNewRowId, oParams)
+                oParams.Add(New Parameter With {.Value = lNewRowId})
+                Jet.Run(oConn, "UPDATE " & sTable & " SET " & String.Join(", ", sSet) & " WHERE rowid = ?", oParams)
             End If
             Dirty.Clear()
         End Sub
