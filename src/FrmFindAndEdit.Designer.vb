@@ -86,6 +86,7 @@ Partial Class FrmFindAndEdit
         '
         'DgvRows
         '
+        Me.DgvRows.AllowUserToAddRows = False
         Me.DgvRows.Location = New System.Drawing.Point(176, 64)
         Me.DgvRows.Name = "DgvRows"
         Me.DgvRows.Size = New System.Drawing.Size(608, 364)
