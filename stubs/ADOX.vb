@@ -25,16 +25,7 @@ Namespace ADOX
     End Enum
 
     Public Class Catalog
-        Private oConn As ADODB.Connection
-
-        Public Property ActiveConnection As ADODB.Connection
-            Get
-                Return oConn
-            End Get
-            Set(ByVal value As ADODB.Connection)
-                oConn = value
-            End Set
-        End Property
+        Public ActiveConnection As ADODB.Connection
 
         ''' <summary>
         ''' The tables of the file as it is now.
@@ -42,7 +33,7 @@ Namespace ADOX
         Public ReadOnly Property Tables As Tables
             Get
                 Dim oTables As New Tables(Me)
-                Using rdr As SqliteDataReader = ADODB.Jet.Command(oConn, "SELECT name FROM sqlite_master WHERE type = 'table' AND name NOT LIKE 'sqlite\_%' ESCAPE '\' ORDER BY name", Nothing).ExecuteReader()
+                Using rdr As SqliteDataReader = ADODB.Jet.Command(ActiveConnection, "SELECT name FROM sqlite_master WHERE type = 'table' AND name NOT LIKE 'sqlite\_%' ESCAPE '\' ORDER BY name", Nothing).ExecuteReader()
                     While rdr.Read()
                         oTables.Items.Add(Table.Load(Me, rdr.GetString(0)))
                     End While
@@ -131,21 +122,12 @@ Namespace ADOX
     End Class
 
     Public Class Table
-        Public Property ParentCatalog As Catalog
+        Public ParentCatalog As Catalog
+        Public Name As String
         Public ReadOnly Columns As New Columns(Me)
         Public ReadOnly Indexes As New List(Of Index)
         Public ReadOnly Keys As New Keys(Me)
         Friend bInFile As Boolean
-        Private sName As String
-
-        Public Property Name As String
-            Get
-                Return sName
-            End Get
-            Set(ByVal value As String)
-                sName = value
-            End Set
-        End Property
 
         Friend Shared Function Load(ByVal cat As Catalog, ByVal sTable As String) As Table
             Dim tbl As New Table With {.ParentCatalog = cat, .Name = sTable, .bInFile = True}

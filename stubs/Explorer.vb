@@ -2,7 +2,9 @@
 ' it was asked to open and lists its files.
 Module Explorer
     Sub Main(ByVal args() As String)
-        Dim sFolder As String = Trim(Split(Join(args, " "), ",")(UBound(Split(Join(args, " "), ","))))
+        ' The folder is the last of the comma-separated switches, as in "/n, /e, folder".
+        Dim sSwitches() As String = Split(Join(args, " "), ",")
+        Dim sFolder As String = Trim(sSwitches(UBound(sSwitches)))
         Console.WriteLine("explorer: " & sFolder)
         For Each sFile As String In IO.Directory.GetFiles(sFolder)
             Console.WriteLine(IO.Path.GetFileName(sFile))
