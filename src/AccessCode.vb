@@ -91,7 +91,7 @@ Module AccessCode
             If tRows(CInt(SNCounted)) = Replace(tRows(CInt(SNCounted)), "Username:", "") Then
                 SNCounted = SNCounted + 1
             Else
-                ReturnUserName = tRows(CInt(SNCounted + 1))
+                If SNCounted < UsernameRowcounted Then ReturnUserName = tRows(CInt(SNCounted + 1))
                 contin = True
             End If
             If SNCounted > UsernameRowcounted Then Exit Do
@@ -134,7 +134,7 @@ Module AccessCode
             If tRows(CInt(SNCounted)) = Replace(tRows(CInt(SNCounted)), "AccessCode:", "") Then
                 SNCounted = SNCounted + 1
             Else
-                ReturnACode = tRows(CInt(SNCounted + 1))
+                If SNCounted < AcodeRowcounted Then ReturnACode = tRows(CInt(SNCounted + 1))
                 contin = True
             End If
             If SNCounted > AcodeRowcounted Then Exit Do

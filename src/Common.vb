@@ -1568,7 +1568,7 @@ L0:
                                     Else
                                         sTblFieldsAll(idx).sFields(u).sType = colField.Type.ToString()
                                     End If
-                                    sTblFieldsAll(idx).sFields(u).iLen = colField.Type
+                                    sTblFieldsAll(idx).sFields(u).iLen = colField.DefinedSize
                                     sTblFieldsAll(idx).sFields(u).sTableNm = sTblNm
                                     u = u + 1
                                 Next
@@ -1662,9 +1662,7 @@ L0:
                             End If
 
                             If .Columns.Count > 1 Then
-                                For Each col In .Columns
-                                    .Columns.Remove(col)
-                                Next
+                                .Columns.Clear()
                             ElseIf .Columns.Count = 1 Then
                                 .Columns(0).Name = sTitles(0)
                                 .Columns(0).Width = iWidth
@@ -1871,7 +1869,7 @@ fail:
             If Len(sFullpath) > 0 Then
                 i = Len(sFullpath)
 
-                While i > 0 AndAlso Not Mid(sFullpath, i, 1) = "\"
+                While i > 0 AndAlso Not (Mid(sFullpath, i, 1) = "\" Or Mid(sFullpath, i, 1) = "/")
                     i = i - 1
                 End While
 
@@ -1912,8 +1910,8 @@ fail:
             PickFileNameFrPath = ""
 
             If Len(sPath) > 0 Then
-                sArr = Split(sPath, "\")
-                ' Returns the part after the last backslash; a name without one comes back whole.
+                sArr = Split(Replace(sPath, "/", "\"), "\")
+                ' Returns the part after the last backslash or slash; a name without one comes back whole.
                 Return sArr(UBound(sArr))
             End If
 

@@ -229,6 +229,9 @@ Public Class FrmMain
                 ReDim sAttrsVsTables(0)
                 sAttrsVsTables(0).sFieldName = sTable.sFieldName
                 sAttrsVsTables(0).sFieldType = sTable.sType
+                sAttrsVsTables(0).bID = sTable.bID
+                sAttrsVsTables(0).bUnique = sTable.bUnique
+                sAttrsVsTables(0).bUniqueGlobal = sTable.bUniqueGlobal
                 ReDim sAttrsVsTables(0).sTableNames(0)
                 sAttrsVsTables(0).sTableNames(0) = sTable.sTableNm
                 iAttrsVsTables = 1
@@ -690,7 +693,10 @@ Public Class FrmMain
             btnRead.Enabled = True
             SetDBConn(strDBFilename)
             sIniFilenameDB = StripExtensionFrFilename(strDBFilename) & ".twini"
+            IniContentsDB = Nothing
             ReadFrIni(sIniFilenameDB, IniContentsDB)
+            sIgnoredTables = PickValuesBySectionFrInidata(IniContentsDB, IniSections.IgnoredTables.ToString)
+            ShowInIgnoredTables(sIgnoredTables)
             ReadData()
         End If
     End Sub
@@ -852,7 +858,7 @@ Public Class FrmMain
     ''' </summary>
     Private Sub AddToIgnoredTables()
         Dim sCand As String
-        sCand = lstTables.SelectedItems.Item(0).SubItems(0).Text
+        If lstTables.SelectedItems.Count > 0 Then sCand = lstTables.SelectedItems.Item(0).SubItems(0).Text
         If Len(sCand) > 0 Then
             AppendToArray(sIgnoredTables, sCand)
             AddToINI(IniContentsDB, sCand, IniSections.IgnoredTables.ToString)
@@ -1103,7 +1109,7 @@ Public Class FrmMain
             sTmp = lstTables.SelectedItems.Item(0).SubItems(0).Text
             For i = 0 To UBound(sTblsToShow)
                 If sTblsToShow(i).s1 = sTmp Then
-                    If Len(sTblsToShow(i).s3) > 0 Then Return True
+                    If Len(sTblsToShow(i).s3) > 0 And sTblsToShow(i).s3 <> "No Key" Then Return True
                 End If
             Next
         Catch ex As Exception
@@ -1340,7 +1346,7 @@ Public Class FrmMain
         End Try
     End Function
     ''' <summary>
-    ''' Uses the selected common field as the key for every shown table with an empty s3. The name
+    ''' Uses the selected common field as the key for every shown table with an empty or "No Key" s3. The name
     ''' is stored in s3 so the list knows the table now has a key.
     ''' </summary>
     Private Sub SetAsPrimaryKeyToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SetAsPrimaryKeyToolStripMenuItem.Click
@@ -1362,7 +1368,7 @@ Public Class FrmMain
             End If
         End If
         For i = 0 To UBound(sTblsToShow)
-            If Len(sTblsToShow(i).s3) = 0 Then
+            If Len(sTblsToShow(i).s3) = 0 Or sTblsToShow(i).s3 = "No Key" Then
                 SetPrimaryKey(sTblsToShow(i).s1, sCand)
                 sTblsToShow(i).s3 = sCand
             End If
@@ -1482,10 +1488,10 @@ Public Class FrmMain
         sFldName = InputBox(sTit, "Enter Primary key field name", sCandidate, 1)
 
         If Len(sFldName) > 0 Then
-            ' Only tables whose s3 is empty get a key. Every refusal is collected and shown in one
+            ' Only tables whose s3 is empty or "No Key" get a key. Every refusal is collected and shown in one
             ' message at the end.
             For i = 0 To UBound(sTblsToShow)
-                If Len(sTblsToShow(i).s3) = 0 Then
+                If Len(sTblsToShow(i).s3) = 0 Or sTblsToShow(i).s3 = "No Key" Then
                     AddPrimaryField(sTblsToShow(i).s1, sFldName, sMsgs)
                 End If
             Next
@@ -1780,6 +1786,7 @@ Public Class FrmMain
         ' An empty file box makes a later ReadData stop right after clearing the lists.
         ' ListView.Clear removes columns as well as rows.
         txbDB.Text = ""
+        sIniFilenameDB = ""
         paDBconn = Nothing
         sTblsToShowLocal = Nothing
         sAttrsTableSpesific = Nothing

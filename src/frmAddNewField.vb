@@ -14,18 +14,20 @@ Public Class frmAddNewField
 
 
             ' The comparison ignores case, so "id" clashes with a common field named "ID".
-            For i = 0 To UBound(FrmMain.sCommonAttrs)
-                If LCase(FrmMain.sCommonAttrs(i).sFieldName) = LCase(sNewField) Then
-                    MsgBox("Field '" & sNewField & "' exists in common attributes. Please try another name.")
-                    Exit Sub
-                End If
-            Next i
+            If isZtests.IsNZFieldTable(FrmMain.sCommonAttrs) Then
+                For i = 0 To UBound(FrmMain.sCommonAttrs)
+                    If LCase(FrmMain.sCommonAttrs(i).sFieldName) = LCase(sNewField) Then
+                        MsgBox("Field '" & sNewField & "' exists in common attributes. Please try another name.")
+                        Exit Sub
+                    End If
+                Next i
+            End If
 
             ' bSelectedTables is set by the caller before the form is shown, and closing the form
             ' resets it to False.
             If Not bSelectedTables Then
-                ' Every shown table gets the column. Only a Primary Key column leaves out the tables
-                ' whose stored key is set (not empty or "No Key").
+                ' Every shown table without the field gets the column. Only a Primary Key column leaves
+                ' out the tables whose stored key is set (not empty or "No Key").
                 For i = 0 To UBound(common.sTblsToShow)
                     Dim sTblNm As String = common.sTblsToShow(i).s1
                     Dim hasPk As Boolean = IsPrimaryKeyInTable(sTblNm)
@@ -34,8 +36,10 @@ Public Class frmAddNewField
                     If hasPk = False Or sType <> "Primary Key" Then
                         If FrmMain.IsFieldInTable(sTblNm, sNewField, sDiscardedTable) = False Then 'the new field not exists in table
                             sNewFld = sNewField
-                        Else 'the new field exists in table
+                        ElseIf sType = "Primary Key" Then 'the new field exists in table
                             sNewFld = FindNameForPrimaryKey()  'sets a new name for the primary key adding a number at the end of the "ID" column name
+                        Else 'the table holds the field already and keeps it
+                            Continue For
                         End If
                         sSql = SetSql(sTblNm, sNewFld, sType) 'set SQL to add new common attribute to every table
                         ' Each table gets its own ALTER statement. If one fails, the loop stops,

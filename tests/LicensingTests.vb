@@ -21,7 +21,11 @@ Public Class LicensingTests
         Said.Clear()
         Forms.FrmLicensing.txbEnterAccessCode.Text = "Username:" & vbCrLf & "31.12.2099 Someone" & vbCrLf & "AccessCode:" & vbCrLf & "abcde"
         Forms.FrmLicensing.btnSet.PerformClick()
-        Assert.Equal({"No valid license detected."}, Said)
+        ' The usual form, each keyword with its value on one line, the access code last.
+        Forms.FrmLicensing.txbEnterAccessCode.Text = "Username: someone" & vbCrLf & "AccessCode: abc123"
+        Forms.FrmLicensing.btnSet.PerformClick()
+        Assert.Equal({"No valid license detected.", "No valid license detected."}, Said)
+        Assert.True(Forms.FrmLicensing.Visible)
         Assert.Equal("", GetPASetting("UserName"))
         Assert.False(Forms.FrmLicensing.bLicOK)
     End Sub

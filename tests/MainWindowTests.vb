@@ -23,6 +23,10 @@ Public Class MainWindowTests
         frm.chkIncludeType.Checked = True
         Assert.Equal({"Audio|1|No Key", "Capacitor|1|ID", "Resistor|2|ID"}, Texts(frm.lstTables))
         Assert.Equal({"Impedance|adInteger", "ID|KeyID:  adKeyPrimary", "Voltage|adInteger", "Value|adDouble"}, Texts(frm.lstTableSpesificAttributes))
+        frm.chkIncludeType.Checked = False
+        Assert.Equal({"Part Number", "PKG_TYPE"}, Texts(frm.lstCommon))
+        Assert.Equal({"Impedance", "ID", "Voltage", "Value"}, Texts(frm.lstTableSpesificAttributes))
+        Assert.Empty(Said)
     End Sub
 
     <Fact>
@@ -36,17 +40,25 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
-    Public Sub BrowseOpensTheDatabaseAndSavesItAsDefault()
+    Public Sub BrowseOpensTheDatabaseWithItsOwnRulesAndSavesItAsDefault()
         MakeDatabook()
-        SavePASetting("DefaultDB", "")
-        strDBFilename = Nothing
+        Dim sOther As String = IO.Path.Combine(Environment.CurrentDirectory, "other.mdb")
+        IO.File.Copy(sDb, sOther)
+        IO.File.WriteAllLines(IO.Path.ChangeExtension(sDb, ".twini"), {"[IgnoredTables]", "Audio", "[Unique]", "PKG_TYPE"})
         frm = Forms.FrmMain
         frm.Visible = True
-        Assert.Equal(0, frm.lstTables.Items.Count)
+        Assert.Equal(2, frm.lstTables.Items.Count)
+        Dialogs.Answer("=" & sOther)
+        frm.btnBrowseDB.PerformClick()
+        Assert.Equal(sOther, GetPASetting("DefaultDB"))
+        Assert.Equal(3, frm.lstTables.Items.Count)
+        Assert.Equal(0, frm.lsbIgnoredTables.Items.Count)
+        Assert.All(frm.lstCommon.Items.Cast(Of ListViewItem), Sub(i) Assert.Equal(frm.lstCommon.BackColor, i.BackColor))
         Dialogs.Answer("=" & sDb)
         frm.btnBrowseDB.PerformClick()
-        Assert.Equal(sDb, GetPASetting("DefaultDB"))
-        Assert.Equal(3, frm.lstTables.Items.Count)
+        Assert.Equal({"Capacitor|1", "Resistor|2"}, Texts(frm.lstTables))
+        Assert.Equal({"Audio"}, frm.lsbIgnoredTables.Items.Cast(Of String))
+        Assert.Equal(UniqueColor, frm.lstCommon.Items(2).BackColor)
     End Sub
 
     <Fact>
@@ -86,8 +98,10 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
-    Public Sub AddNewCommonFieldGoesToEveryShownTable()
-        Open()
+    Public Sub AddNewCommonFieldGoesToEveryShownTableThatLacksIt()
+        ' Diode shares no field with the other tables and holds the new field already.
+        Open("CREATE TABLE Diode (ID INTEGER PRIMARY KEY, Supplier TEXT (20));")
+        Assert.Equal(0, frm.lstCommon.Items.Count)
         frm.AddNewFieldToolStripMenuItem.PerformClick()
         With Forms.frmAddNewField
             .txbNewField.Text = "Supplier"
@@ -95,8 +109,9 @@ Public Class MainWindowTests
             .btnAddCommon.PerformClick()
         End With
         Assert.Contains("Field 'Supplier' addition completed.", Said)
-        Assert.Equal({"Part Number", "PKG_TYPE", "Supplier"}, Texts(frm.lstCommon))
+        Assert.Equal({"Supplier"}, Texts(frm.lstCommon))
         Assert.Equal("VARCHAR(255)", Query("SELECT type FROM pragma_table_info('Audio') WHERE name = 'Supplier'"))
+        Assert.Equal("ID|Supplier", Query("SELECT group_concat(name, '|') FROM pragma_table_info('Diode')"))
     End Sub
 
     <Fact>
@@ -150,6 +165,7 @@ Public Class MainWindowTests
     <Fact>
     Public Sub SetAsPrimaryKeyKeysTheTablesWithoutKey()
         Open()
+        frm.chkIncludeType.Checked = True
         Pick(frm.lstCommon, "Part Number")
         Dialogs.Answer("Yes")
         frm.SetAsPrimaryKeyToolStripMenuItem.PerformClick()
@@ -161,7 +177,10 @@ Public Class MainWindowTests
     <Fact>
     Public Sub AddPrimaryKeyToSelectedTableAddsAnAutonumberColumn()
         Open("INSERT INTO Audio VALUES ('A-MIC', 'MIC3', 0);")
+        frm.chkIncludeType.Checked = True
         Pick(frm.lstTables, "Audio")
+        GetType(ToolStripDropDown).GetMethod("OnOpening", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm.CmsForTableListWithIDaddition, {New ComponentModel.CancelEventArgs()})
+        Assert.True(frm.AddPrimaryKeyToolStripMenuItem.Available)
         Dialogs.Answer("=IDaudio")
         frm.AddPrimaryKeyToolStripMenuItem.PerformClick()
         Assert.Equal("A-SPK|1;A-MIC|2", Query("SELECT [Part Number], IDaudio FROM Audio"))
@@ -171,6 +190,7 @@ Public Class MainWindowTests
     <Fact>
     Public Sub AddPrimaryKeyToAllTablesWithoutListsTheRefusals()
         Open("CREATE TABLE Inductor ([Part Number] TEXT (40), PKG_TYPE TEXT (40), Code TEXT (10));")
+        frm.chkIncludeType.Checked = True
         Dialogs.Answer("=Code")
         frm.AddPrimaryKeyToAllTablesWoToolStripMenuItem.PerformClick()
         Assert.Equal("Code", Query("SELECT name FROM pragma_table_info('Audio') WHERE pk = 1"))
@@ -190,6 +210,7 @@ Public Class MainWindowTests
         frm.CopyAsNewTableToolStripMenuItem.PerformClick()
         Assert.Equal("0", Query("SELECT count(*) FROM Resistor2"))
         Assert.Equal("ID|Part Number|PKG_TYPE|Value", Query("SELECT group_concat(name, '|') FROM pragma_table_info('Resistor2')"))
+        Assert.Equal("TEXT (40)", Query("SELECT type FROM pragma_table_info('Resistor2') WHERE name = 'PKG_TYPE'"))
         Assert.Equal("ID", Query("SELECT name FROM pragma_table_info('Resistor2') WHERE pk = 1"))
         Assert.Contains("Resistor2|0", Texts(frm.lstTables))
     End Sub
@@ -205,10 +226,14 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
-    Public Sub CloseDatabaseEmptiesTheWindow()
+    Public Sub CloseDatabaseEmptiesTheWindowAndLeavesItsRules()
         Open()
+        Pick(frm.lstCommon, "PKG_TYPE")
+        frm.SetAsLocalUniqueFieldToolStripMenuItem.PerformClick()
         frm.CloseDatabaseToolStripMenuItem.PerformClick()
         Assert.Equal("", frm.txbDB.Text)
         Assert.Equal(0, frm.lstTables.Items.Count + frm.lstCommon.Items.Count + frm.lstTableSpesificAttributes.Items.Count)
+        frm.Close()
+        Assert.Equal({"[Unique]", "PKG_TYPE"}, IO.File.ReadAllLines(IO.Path.ChangeExtension(sDb, ".twini")).Where(Function(s) s <> ""))
     End Sub
 End Class

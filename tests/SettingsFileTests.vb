@@ -42,6 +42,9 @@ Public Class SettingsFileTests
 
     <Fact>
     Public Sub IgnoredTablesAreKeptInTheTwiniAndStillIgnoredAfterARestart()
+        frm.lstTables.SelectedItems.Clear()
+        frm.AddToIgnoredTablesToolStripMenuItem.PerformClick()
+        Assert.Equal(3, frm.lstTables.Items.Count)
         Pick(frm.lstTables, "Audio")
         frm.AddToIgnoredTablesToolStripMenuItem.PerformClick()
         Assert.Equal({"Capacitor|1", "Resistor|2"}, Texts(frm.lstTables))
@@ -79,9 +82,23 @@ Public Class SettingsFileTests
     End Sub
 
     <Fact>
+    Public Sub ARuleAndAKeyOnTheFirstFieldReadKeepTheirMarks()
+        Pick(frm.lstTables, "Audio")
+        frm.AddToIgnoredTablesToolStripMenuItem.PerformClick()
+        Pick(frm.lstCommon, "ID")
+        frm.SetAsLocalUniqueFieldToolStripMenuItem.PerformClick()
+        frm.btnRead.PerformClick()
+        frm.chkIncludeType.Checked = True
+        Assert.Equal("ID|KeyID:  adKeyPrimary", Texts(frm.lstCommon)(0))
+        Assert.Equal(UniqueColor, frm.lstCommon.Items(0).BackColor)
+    End Sub
+
+    <Fact>
     Public Sub SaveTemplateWritesEachFieldThenTheTableSpecificOnes()
-        Dim sTpl As String = IO.Path.Combine(Environment.CurrentDirectory, "fields.tpl")
-        Dialogs.Answer("=" & sTpl)
+        ' The proposed name, in the database's folder, is taken as it is.
+        Dim sTpl As String = IO.Path.Combine(Environment.CurrentDirectory, "Tweaker_databook.tpl")
+        Environment.CurrentDirectory = IO.Directory.CreateDirectory("elsewhere").FullName
+        Dialogs.Answer("Save")
         frm.SavePropertyListAsTemplateToolStripMenuItem.PerformClick()
         Assert.Equal({"Part Number;adVarWChar;adVarWChar", "PKG_TYPE;adVarWChar;adVarWChar", "Impedance;adInteger;adInteger",
                       "ID;adKeyPrimary;adKeyPrimary", "Voltage;adInteger;adInteger", "Value;adDouble;adDouble", "[tablespesific]",
