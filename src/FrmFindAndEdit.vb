@@ -54,13 +54,14 @@ Public Class FrmFindAndEdit
         Try
             If Len(sTable) = 0 Then Exit Sub
             Dim sField As String = If(RbParttype.Checked, sIndexFieldNmPartNumber, sDecalField)
-            Dim adapter As New SqliteDataAdapter("select * from [" & sTable & "] where [" & sField & "] like ?", "Data Source=" & strDBFilename)
+            Dim adapter As New SqliteDataAdapter("select * from [" & sTable & "] where coalesce([" & sField & "], '') like ?", "Data Source=" & strDBFilename)
             adapter.SelectCommand.Parameters.AddWithValue("@Find", "%" & TxbSearch.Text & "%")
             dtblRows = New DataTable("Rows")
             adapter.Fill(dtblRows)
             With DgvRows
                 .DataSource = dtblRows
                 .ReadOnly = Len(sKeyField) = 0
+                If Len(sKeyField) > 0 Then .Columns(sKeyField).ReadOnly = True
             End With
         Catch ex As Exception
             MsgBox(ex.Message)

@@ -15,7 +15,7 @@ Public Class FrmProjects
 
     Private Sub FrmProjects_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         bLoad = True
-        strDBFilename = GetPASetting("DefaultDB")
+        If Len(strDBFilename) = 0 Then strDBFilename = GetPASetting("DefaultDB")
         con1 = New SqliteConnection("Data Source=" & strDBFilename)
         If FileOrFolderExists(strDBFilename) Then
             If Not SetDBConn(strDBFilename) Then

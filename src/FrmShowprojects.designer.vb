@@ -30,6 +30,7 @@ Partial Class FrmShowprojects
         '
         'DgvProjectlist
         '
+        Me.DgvProjectlist.AllowUserToAddRows = False
         Me.DgvProjectlist.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.DgvProjectlist.Location = New System.Drawing.Point(11, 10)
         Me.DgvProjectlist.Margin = New System.Windows.Forms.Padding(4)

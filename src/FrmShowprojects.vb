@@ -55,11 +55,12 @@ Public Class FrmShowprojects
     Public Sub ShowprojectsWithDecal(ByRef SDecal As String)
         Dim sQParts As String = "SELECT distinct tblProjects.LayoutFile, tblProjects.ProjectName, tblProjects.ProjectVersion, tblProjects.VariantName, tblParts.[Part Number], tblprojects.Idproj   From tblParts INNER Join tblProjects On tblParts.IDproj = tblProjects.IDproj  " &
             "Where (((tblParts.[Decal])=?))"
+        SdecalSearch = SDecal
+        SPartnumberSearch = ""
         ShowInDgvParts(sQParts, SDecal)
         ' bData makes the Load handler size the grid when the form is first shown.
         bData = True
         Me.Text = "Projects with Decal: '" & SDecal & "'."
-        SdecalSearch = SDecal
         ReSizeMe()
 
     End Sub
@@ -67,8 +68,9 @@ Public Class FrmShowprojects
     Public Sub ShowprojectsWithpart(ByRef Spartnumber As String)
         Dim sQParts As String = "SELECT distinct tblProjects.LayoutFile, tblProjects.ProjectName, tblProjects.ProjectVersion, tblProjects.VariantName,  tblParts.[Part Number], tblprojects.Idproj  From tblParts INNER Join tblProjects On tblParts.IDproj = tblProjects.IDproj  " &
             "Where (((tblParts.[Part Number])=?))"
-        ShowInDgvParts(sQParts, Spartnumber)
         SPartnumberSearch = Spartnumber
+        SdecalSearch = ""
+        ShowInDgvParts(sQParts, Spartnumber)
         bData = True
         Me.Text = "Projects with Part Number: '" & Spartnumber & "'."
         ReSizeMe()
@@ -130,8 +132,7 @@ Public Class FrmShowprojects
                 Dim lngIDnum As Long = ReadIDFromRow(DgvProjectlist.Rows(e.RowIndex))
                 FrmPartsLoad.bCallBy = True
                 FrmPartsLoad.Visible = True
-                ' The decal search is checked first, so if both search strings were ever set on
-                ' one instance, the part number search would not be used.
+                ' Each search sets its own string and clears the other one.
                 If Len(SdecalSearch) > 0 Then
                     FrmPartsLoad.ShowProjectparts(lngIDnum, "", SdecalSearch)
 

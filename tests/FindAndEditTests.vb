@@ -26,6 +26,7 @@ Public Class FindAndEditTests
         frm.TxbSearch.Text = "R0402"
         frm.BtnFind.PerformClick()
         Assert.Equal({"2|R-1K|R0402|1000"}, Cells(frm.DgvRows))
+        Assert.True(frm.DgvRows.Rows(0).Cells(0).ReadOnly)
         With frm.DgvRows
             .CurrentCell = .Rows(0).Cells(3)
             .BeginEdit(True)
@@ -39,6 +40,12 @@ Public Class FindAndEditTests
         frm.DgvRows.CurrentCell = frm.DgvRows.Rows(0).Cells(1)
         frm.ChkShowAffected.Checked = True
         Assert.Equal("BRD33", Forms.FrmShowprojects.DgvProjectlist.Rows(0).Cells(1).Value)
+        frm.TxbSearch.Text = "R-1"
+        frm.BtnFind.PerformClick()
+        frm.DgvRows.CurrentCell = frm.DgvRows.Rows(1).Cells(1)
+        Assert.Equal({"BRD40.pcb|BRD40|B||R-1K"}, Cells(Forms.FrmShowprojects.DgvProjectlist))
+        Assert.Equal(1, Forms.FrmShowprojects.DgvProjectlist.Rows.Count)
+        Assert.Empty(Said)
         frm.BtnClose.PerformClick()
         Assert.True(Forms.FrmMain.Visible)
     End Sub
@@ -65,6 +72,11 @@ Public Class FindAndEditTests
         frm.TxbSearch.Text = "XYZ"
         frm.BtnFind.PerformClick()
         Assert.Empty(Cells(frm.DgvRows))
+        ' An empty search lists every row, those with an empty Part Number too.
+        Query("INSERT INTO Audio VALUES (NULL, 'MIC3', 0)")
+        frm.TxbSearch.Text = ""
+        frm.BtnFind.PerformClick()
+        Assert.Equal({"A-SPK|SPK20|8", "|MIC3|0"}, Cells(frm.DgvRows))
     End Sub
 
     <Fact>

@@ -12,9 +12,12 @@ Public Class ProjectTests
 
     <Fact>
     Public Sub ProjectsWindowListsEditsAndShowsPartsOfAProject()
+        ' The open database is used, not the one saved by Browse.
+        SavePASetting("DefaultDB", IO.Path.Combine(Environment.CurrentDirectory, "other.mdb"))
         Dim frm As FrmProjects = Forms.FrmProjects
         frm.Visible = True
         Assert.Equal({"BRD33|A|BRD33.pcb", "BRD40|B|BRD40.pcb"}, Cells(frm.DGVprojects))
+        Assert.Equal(sDb, strDBFilename)
         With frm.DGVprojects
             .CurrentCell = .Rows(0).Cells(1)
             .BeginEdit(True)
@@ -62,8 +65,15 @@ Public Class ProjectTests
         Assert.Equal({"BRD33.pcb|BRD33|A||R-10K"}, Cells(frm.DgvProjectlist))
         frm.DgvProjectlist.CurrentCell = frm.DgvProjectlist.Rows(0).Cells(1)
         Assert.Equal({"R1|R-10K|R0603"}, Cells(Forms.FrmPartsLoad.DataGridView1))
-        frm.ShowprojectsWithDecal("R0402")
+        ' Each later search fills the open window and shows the entered row's parts by its own value.
+        frm.ShowprojectsWithDecal("C0603")
+        Assert.Equal(1, frm.DgvProjectlist.Rows.Count)
+        Assert.Equal({"C1|C-10N|C0603"}, Cells(Forms.FrmPartsLoad.DataGridView1))
+        frm.ShowprojectsWithpart("R-1K")
         Assert.Equal({"BRD40.pcb|BRD40|B||R-1K"}, Cells(frm.DgvProjectlist))
+        Assert.Equal(1, frm.DgvProjectlist.Rows.Count)
+        Assert.Equal("Parts using Part Number 'R-1K'", Forms.FrmPartsLoad.Text)
+        Assert.Empty(Said)
     End Sub
 
     <Fact>
