@@ -2013,6 +2013,8 @@ L0:
         Try
             RS = New Recordset
             For i = 0 To UBound(sAttrsToCheck)
+                ' A field the table does not hold is left out for that table.
+                If Not FieldExists(sTableNm, sAttrsToCheck(i)) Then Continue For
                 ' multiple criteria
                 RS.Open("Select * from [" & sTableNm & "] where [" & sAttrsToCheck(i) & "]  IS NULL OR [" & sAttrsToCheck(i) & "]  = '';",
                         paDBconn, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockReadOnly)
@@ -2042,22 +2044,23 @@ L0:
 
             For j = 0 To UBound(sAttrsToCheck)
                 For i = 0 To UBound(sTblsToShow)
-                    ' One grouped query per field and shown table. Count on a field skips Nulls,
-                    ' so Null values are never reported as duplicates.
+                    If Not FieldExists(sTblsToShow(i).s1, sAttrsToCheck(j)) Then Continue For
+                    ' One grouped query per field and shown table that holds it. Count on a field
+                    ' skips Nulls, so Null values are never reported as duplicates.
                     sAux = "SELECT First([" & sTblsToShow(i).s1 & "].[" & sAttrsToCheck(j) & "]) AS [" & sAttrsToCheck(j) &
                     "],  Count([" & sTblsToShow(i).s1 & "].[" & sAttrsToCheck(j) & "]) As NumberOfDups" &
                     "  From  [" & sTblsToShow(i).s1 & "]  Group By [" & sAttrsToCheck(j) & "]  HAVING(((Count([" & sAttrsToCheck(j) & "] )) > 1))"
 
                     rset.Open(sAux, paDBconn, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockReadOnly)
 
-                    If rset.RecordCount > 0 Then
-                        ' Only the first duplicated value of each table and field is read, giving
-                        ' at most one report line per pair. Entries have the form
-                        ' "table:field:value".
+                    Do Until rset.EOF
+                        ' Each duplicated value of each table and field gives one report line.
+                        ' Entries have the form "table:field:value".
                         sCand = sTblsToShow(i).s1 & ":" & sAttrsToCheck(j) & ":" & rset.Fields(sAttrsToCheck(j)).Value
                         AppendToArray(sA, sCand)
                         blse = True
-                    End If
+                        rset.MoveNext()
+                    Loop
 
                     rset.Close()
                 Next

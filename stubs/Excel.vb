@@ -82,7 +82,7 @@ Namespace Excel
                     Next
                     sLines.Add(String.Join(",", sCells))
                 Next
-                If Not IO.File.Exists(CsvFile) Then Console.WriteLine("Excel: sheet " & Name & " in " & CsvFile)
+                Console.WriteLine("Excel: sheet " & Name & " in " & CsvFile)
                 IO.File.WriteAllLines(CsvFile, sLines)
             End Set
         End Property

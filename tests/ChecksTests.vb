@@ -22,6 +22,21 @@ Public Class ChecksTests
         frm.Visible = True
     End Sub
 
+    ''' <summary>
+    ''' Answers Yes to "Show the list in Excel?" with a newly started Excel, and reads the report
+    ''' from the file whose path Excel last prints.
+    ''' </summary>
+    Private Function ReportInExcel(ByVal mnuCheck As ToolStripMenuItem) As String()
+        Dim oExcel As New Excel.Application
+        Dim oPrinted As New IO.StringWriter
+        Dim oOut As IO.TextWriter = Console.Out
+        Console.SetOut(oPrinted)
+        Dialogs.Answer("Yes")
+        mnuCheck.PerformClick()
+        Console.SetOut(oOut)
+        Return IO.File.ReadAllLines(Split(oPrinted.ToString().Trim(), " in ").Last())
+    End Function
+
     <Fact>
     Public Sub GlobalCheckReportsAValueThatStandsInTwoTables()
         Open()
@@ -33,32 +48,32 @@ Public Class ChecksTests
     <Fact>
     Public Sub MoreThanTenDuplicatesListTheFirstTenAndExcelGetsThemAll()
         Open("INSERT INTO Audio ([Part Number]) VALUES ('D1'), ('D2'), ('D3'), ('D4'), ('D5'); INSERT INTO Capacitor ([Part Number]) VALUES ('D1'), ('D2'), ('D3'), ('D4'), ('D5');")
-        Dialogs.Answer("Yes")
-        frm.CheckForDuplicatesToolStripMenuItem.PerformClick()
+        Dim sLines() As String = ReportInExcel(frm.CheckForDuplicatesToolStripMenuItem)
         Assert.StartsWith("More than 10 Duplicates found. First ones listed:" & vbCrLf & "Audio - Part Number - D1" & vbCrLf, Said(0))
         Assert.Equal(10, Split(Said(0), " - Part Number - ").Length - 1)
-        Dim sheet As Excel.Worksheet = GetObject(, "Excel.Application").ActiveWorkbook.Worksheets("Report")
-        Dim sLines() As String = IO.File.ReadAllLines(sheet.CsvFile)
         Assert.Equal("""Table name"",""Field name"",""Value""", sLines(0))
         Assert.Equal(13, sLines.Length)
         Assert.Equal("""Resistor"",""Part Number"",""R-10K""", sLines(12))
     End Sub
 
     <Fact>
-    Public Sub LocalCheckReportsAValueTwiceInOneTable()
-        Open()
-        Dialogs.Answer("No")
-        frm.CheckForDuplicatesToolStripMenuItem1.PerformClick()
-        Assert.Equal({"Duplicates found:" & vbCrLf & "Resistor - PKG_TYPE - R0603" & vbCrLf & vbCrLf & "Show the list in Excel?"}, Said)
+    Public Sub LocalCheckReportsEachValueTwiceInOneTableAndSkipsTablesWithoutTheField()
+        Open("INSERT INTO Resistor VALUES (4, 'R-2K', 'R0402', 2000);")
+        ' Value is held by Resistor alone.
+        AddToINI(IniContentsDB, "Value", "Unique")
+        Dim sLines() As String = ReportInExcel(frm.CheckForDuplicatesToolStripMenuItem1)
+        Assert.Equal({"Duplicates found:" & vbCrLf & "Resistor - PKG_TYPE - R0402" & vbCrLf & "Resistor - PKG_TYPE - R0603" & vbCrLf & vbCrLf & "Show the list in Excel?"}, Said)
+        Assert.Equal({"""Resistor"",""PKG_TYPE"",""R0402""", """Resistor"",""PKG_TYPE"",""R0603"""}, sLines.Skip(1))
     End Sub
 
     <Fact>
     Public Sub EmptyValuesAreCountedPerTable()
         Open()
+        AddToINI(IniContentsDB, "Value", "Unique")
         frm.CheckForEmptyValuesToolStripMenuItem.PerformClick()
         frm.CheckForEmptyValuesToolStripMenuItem1.PerformClick()
         Assert.Equal({"Total 1 empty fields found for attributes 'Part Number'. Tables:" & vbCrLf & "1 empty fields in table 'Capacitor'.",
-                      "Total 1 empty fields found for attributes 'PKG_TYPE'." & vbCrLf & "Tables:" & vbCrLf & "1 empty fields in table 'Capacitor'."}, Said)
+                      "Total 1 empty fields found for attributes 'PKG_TYPE, Value'." & vbCrLf & "Tables:" & vbCrLf & "1 empty fields in table 'Capacitor'."}, Said)
     End Sub
 
     <Fact>
