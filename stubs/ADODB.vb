@@ -307,7 +307,6 @@ Namespace ADODB
             Using rdr As SqliteDataReader = Command(oConn, "PRAGMA table_info([" & sTable & "])", Nothing).ExecuteReader()
                 While rdr.Read()
                     If CInt(rdr("pk")) > 0 Then
-                        If CStr(rdr("name")) = sKey Then Exit Sub
                         Throw New InvalidOperationException("Table '" & sTable & "' already has a primary key.")
                     End If
                     sCols.Add("[" & CStr(rdr("name")) & "]")

@@ -45,7 +45,7 @@ Namespace ADOX
         ''' <summary>
         ''' The ADO type of a column's declared SQLite type, and its size from "Text (100)".
         ''' </summary>
-        Public Shared Function TypeFromDeclared(ByVal sDeclared As String, ByRef iSize As Integer) As DataTypeEnum
+        Friend Shared Function TypeFromDeclared(ByVal sDeclared As String, ByRef iSize As Integer) As DataTypeEnum
             Dim s As String = UCase(sDeclared)
             Dim m As Match = Regex.Match(s, "\(\s*(\d+)")
             iSize = If(m.Success, CInt(m.Groups(1).Value), 255)
@@ -59,7 +59,6 @@ Namespace ADOX
         Friend Shared Function DeclaredFromType(ByVal oCol As Column) As String
             Select Case oCol.Type
                 Case DataTypeEnum.adInteger
-                    If CBool(oCol.Properties("AutoIncrement").Value) Then Return "INTEGER PRIMARY KEY AUTOINCREMENT"
                     Return "INTEGER"
                 Case DataTypeEnum.adDouble
                     Return "DOUBLE"
@@ -104,7 +103,7 @@ Namespace ADOX
         End Property
 
         ''' <summary>
-        ''' Creates the table in the file with the columns it holds, and its primary key.
+        ''' Creates the table in the file with the columns it holds.
         ''' </summary>
         Public Sub Append(ByVal tbl As Table)
             Dim sDefs As New List(Of String)
@@ -112,8 +111,6 @@ Namespace ADOX
                 sDefs.Add("[" & col.Name & "] " & Catalog.DeclaredFromType(col))
             Next
             ADODB.Jet.Run(oCat.ActiveConnection, "CREATE TABLE [" & tbl.Name & "] (" & String.Join(", ", sDefs) & ")", Nothing)
-            tbl.ParentCatalog = oCat
-            tbl.bInFile = True
         End Sub
 
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
@@ -213,16 +210,13 @@ Namespace ADOX
         End Property
 
         ''' <summary>
-        ''' A name or a Column; on a table in the file the column is added there too.
+        ''' A name or a Column.
         ''' </summary>
         Public Sub Append(ByVal oItem As Object, Optional ByVal iType As DataTypeEnum = DataTypeEnum.adVarWChar, Optional ByVal iDefinedSize As Integer = 0)
             Dim col As Column = TryCast(oItem, Column)
             If col Is Nothing Then col = New Column With {.Name = CStr(oItem), .Type = iType, .DefinedSize = iDefinedSize}
             col.oTable = oTable
             Items.Add(col)
-            If oTable IsNot Nothing AndAlso oTable.bInFile Then
-                ADODB.Jet.Run(oTable.ParentCatalog.ActiveConnection, "ALTER TABLE [" & oTable.Name & "] ADD COLUMN [" & col.Name & "] " & Catalog.DeclaredFromType(col), Nothing)
-            End If
         End Sub
 
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator

@@ -11,21 +11,15 @@ Namespace Excel
         Public Sub New()
             RunningObjects.Running("Excel.Application") = Me
         End Sub
-
-        Public ReadOnly Property ActiveWorkbook As Workbook
-            Get
-                Return Workbooks.Items(Workbooks.Items.Count - 1)
-            End Get
-        End Property
     End Class
 
     Public Class Workbooks
-        Friend Items As New List(Of Workbook)
+        Private iBooks As Integer
 
         Public Function Add() As Workbook
             Dim wb As New Workbook
-            Items.Add(wb)
-            wb.Sheets.Add(New Worksheet With {.Name = "Sheet1", .sFile = IO.Path.Combine(IO.Path.GetTempPath(), "Book" & Items.Count & "_Sheet")})
+            iBooks += 1
+            wb.Sheets.Add(New Worksheet With {.Name = "Sheet1", .sFile = IO.Path.Combine(IO.Path.GetTempPath(), "Book" & iBooks & "_Sheet")})
             Return wb
         End Function
     End Class
@@ -34,16 +28,11 @@ Namespace Excel
         Friend Sheets As New List(Of Worksheet)
 
         ''' <summary>
-        ''' By position from 1, or by name; an unknown one throws.
+        ''' By position from 1.
         ''' </summary>
-        Public ReadOnly Property Worksheets(ByVal Index As Object) As Worksheet
+        Public ReadOnly Property Worksheets(ByVal Index As Integer) As Worksheet
             Get
-                If TypeOf Index Is String Then
-                    Dim ws As Worksheet = Sheets.Find(Function(s) String.Equals(s.Name, CStr(Index), StringComparison.OrdinalIgnoreCase))
-                    If ws Is Nothing Then Throw New ArgumentException("Subscript out of range: " & CStr(Index))
-                    Return ws
-                End If
-                Return Sheets(CInt(Index) - 1)
+                Return Sheets(Index - 1)
             End Get
         End Property
     End Class
@@ -82,15 +71,10 @@ Namespace Excel
                     Next
                     sLines.Add(String.Join(",", sCells))
                 Next
-                Console.WriteLine("Excel: sheet " & Name & " in " & CsvFile)
-                IO.File.WriteAllLines(CsvFile, sLines)
+                Dim sCsvFile As String = sFile & "_" & Name & ".csv"
+                Console.WriteLine("Excel: sheet " & Name & " in " & sCsvFile)
+                IO.File.WriteAllLines(sCsvFile, sLines)
             End Set
-        End Property
-
-        Public ReadOnly Property CsvFile As String
-            Get
-                Return sFile & "_" & Name & ".csv"
-            End Get
         End Property
     End Class
 

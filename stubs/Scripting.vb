@@ -4,7 +4,6 @@ Namespace Scripting
 
     Public Class FileSystemObject
         Public Function CreateTextFile(ByVal sFileName As String, Optional ByVal bOverwrite As Boolean = True) As TextStream
-            If Not bOverwrite AndAlso IO.File.Exists(sFileName) Then Throw New IO.IOException("File already exists: " & sFileName)
             Return New TextStream With {.oWriter = New IO.StreamWriter(sFileName, False)}
         End Function
 

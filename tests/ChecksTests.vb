@@ -76,12 +76,31 @@ Public Class ChecksTests
                       "Total 1 empty fields found for attributes 'PKG_TYPE, Value'." & vbCrLf & "Tables:" & vbCrLf & "1 empty fields in table 'Capacitor'."}, Said)
     End Sub
 
+    Private Declare Function dup Lib "libc" (ByVal iFd As Integer) As Integer
+    Private Declare Function dup2 Lib "libc" (ByVal iFd As Integer, ByVal iToFd As Integer) As Integer
+
     <Fact>
     Public Sub OpenFileLocationStartsExplorerOnTheDatabaseFolder()
         MakeDatabook()
         Forms.FrmMain.Visible = True
-        ' Explorer is found beside the program, where the program runs.
+        Dim sFolder As String = Environment.CurrentDirectory & "/"
+        Dim sPrinted As String = IO.Path.Combine(sFolder, "explorer.txt")
+        ' Explorer is found beside the program, where the program runs; it prints to a file of the
+        ' test's own, given to it as its standard output.
         Environment.CurrentDirectory = AppDomain.CurrentDomain.BaseDirectory
-        Forms.FrmMain.BrowseToolStripMenuItem.PerformClick()
+        Using fs As New IO.FileStream(sPrinted, IO.FileMode.Create)
+            Dim iOut As Integer = dup(1)
+            dup2(fs.SafeFileHandle.DangerousGetHandle().ToInt32(), 1)
+            Forms.FrmMain.BrowseToolStripMenuItem.PerformClick()
+            dup2(iOut, 1)
+        End Using
+        Dim sLines() As String = {}
+        For i As Integer = 1 To 100
+            Threading.Thread.Sleep(100)
+            sLines = IO.File.ReadAllLines(sPrinted)
+            If sLines.Contains("databook.mdb") Then Exit For
+        Next
+        Assert.Equal("explorer: " & sFolder, sLines(0))
+        Assert.Contains("databook.mdb", sLines)
     End Sub
 End Class

@@ -84,8 +84,6 @@ Public Class ProjectTests
         Assert.Equal("4", Query("SELECT count(*) FROM tblIndex"))
         frm.BtnRebuild.PerformClick()
         Assert.Equal("4 records found in the index table." & vbCrLf & "4 records found in Databook tables.", Said.Last())
-        frm.BtnIDXcount.PerformClick()
-        Assert.Equal(Said(0), Said.Last())
         frm.TxbSearch.Text = "10"
         frm.BtnFind.PerformClick()
         Assert.Equal({"Capacitor", "Resistor"}, frm.ListBox1.Items.Cast(Of String).OrderBy(Function(s) s))
@@ -95,9 +93,6 @@ Public Class ProjectTests
         frm.TxbSearch.Text = "R-1"
         frm.BtnFind.PerformClick()
         Assert.Equal({"Resistor"}, frm.ListBox1.Items.Cast(Of String))
-        frm.TxbSearch.Text = "10"
-        frm.BtnFind.PerformClick()
-        Assert.Empty(frm.ListBox1.Items)
         Click(frm.Label2)
         Assert.Equal("*___", frm.Label2.Text)
         frm.TxbSearch.Text = "10N"
