@@ -1689,7 +1689,7 @@ L0:
                             If .Columns.Count > 2 Then
                                 Dim x As Integer = .Columns.Count
                                 For Each col In .Columns
-                                    .Columns.Remove(col)
+                                    .Columns.RemoveAt(.Columns.Count - 1)
                                     x = x - 1
                                     If x = 2 Then Exit For
                                 Next

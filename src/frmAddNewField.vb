@@ -253,12 +253,14 @@ Public Class frmAddNewField
 
             If Len(sFldNm) > 0 Then
 
-                For i = 0 To UBound(FrmMain.sCommonAttrs)
-                    If LCase(FrmMain.sCommonAttrs(i).sFieldName) = LCase(sFldNm) Then
-                        MsgBox("Field '" & sFldNm & "' exists in common attributes. Please try another name.")
-                        Exit Sub
-                    End If
-                Next i
+                If isZtests.IsNZFieldTable(FrmMain.sCommonAttrs) Then
+                    For i = 0 To UBound(FrmMain.sCommonAttrs)
+                        If LCase(FrmMain.sCommonAttrs(i).sFieldName) = LCase(sFldNm) Then
+                            MsgBox("Field '" & sFldNm & "' exists in common attributes. Please try another name.")
+                            Exit Sub
+                        End If
+                    Next i
+                End If
 
                 Dim stype As String = lsbType.SelectedItem
                 If Len(stype) > 0 Then btnAddCommon.Enabled = True

@@ -26,6 +26,10 @@ Public Class MainWindowTests
         frm.chkIncludeType.Checked = False
         Assert.Equal({"Part Number", "PKG_TYPE"}, Texts(frm.lstCommon))
         Assert.Equal({"Impedance", "ID", "Voltage", "Value"}, Texts(frm.lstTableSpesificAttributes))
+        frm.btnRead.PerformClick()
+        Assert.Equal({"Table name", "Comps"}, frm.lstTables.Columns.Cast(Of ColumnHeader).Select(Function(c) c.Text))
+        frm.chkIncludeType.Checked = True
+        Assert.Equal({"Table name", "Comps", "KeyID"}, frm.lstTables.Columns.Cast(Of ColumnHeader).Select(Function(c) c.Text))
         Assert.Empty(Said)
     End Sub
 
@@ -104,8 +108,10 @@ Public Class MainWindowTests
         Assert.Equal(0, frm.lstCommon.Items.Count)
         frm.AddNewFieldToolStripMenuItem.PerformClick()
         With Forms.frmAddNewField
-            .txbNewField.Text = "Supplier"
             .lsbType.SelectedItem = "VarChar"
+            .txbNewField.Text = "Supplier"
+            GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(.txbNewField, {New KeyEventArgs(Keys.Enter)})
+            Assert.True(.btnAddCommon.Enabled)
             .btnAddCommon.PerformClick()
         End With
         Assert.Contains("Field 'Supplier' addition completed.", Said)
