@@ -183,10 +183,12 @@ L0:
 
                     If fld.Name = sFldNm Then
                         FieldExists = True
+                        .Close()
                         Exit Function
                     End If
                 Next
 
+                .Close()
                 rs = Nothing
             End With
             FieldExists = False
@@ -283,7 +285,7 @@ L0:
 
         Catch ex As Exception
             MsgBox(ex.Message)
-            CreateTableTmp = True
+            CreateTableTmp = False
         End Try
     End Function
     Public Function CreateTable(ByRef sTblNm As String, ByRef sSourceTableNm As String, sFieldNm As String) As Boolean
@@ -493,6 +495,7 @@ L0:
             tbl = Nothing
             Key = Nothing
             cat = Nothing
+            connx.Close()
             connx = Nothing
 
             SetPrimaryKey = True
@@ -794,7 +797,7 @@ L0:
         sana2 = Replace(sana2, "MH", "m")
         sana2 = Replace(sana2, "mH", "m")
         sana2 = Replace(sana2, "UH", "u")
-        sana2 = Replace(sana2, "mH", "m")
+        sana2 = Replace(sana2, "uH", "u")
         sana2 = Replace(sana2, "NH", "n")
         sana2 = Replace(sana2, "nH", "n")
         sana2 = Replace(sana2, "PH", "p")
@@ -844,6 +847,8 @@ L0:
                     lngExpPlace = lngCharPlace
                     strChar = strAppu
                     dblKerroin = KirjainkerroinLuvuksi(strAppu, strTable, dblFaktori)
+                    ' A letter that is not in the table has no factor, and the value is an error.
+                    If dblKerroin = 0 Then blError = True
                 End If
 
             End If
@@ -905,7 +910,7 @@ L1:
     ' Takes the base on KIR and converts it to numeric value on LUKU
     Public Function KirjainkerroinLuvuksi(ByVal strkerroin As String, ByRef strTable() As String, dblValueTable() As Double) As Double
         ' Scans indexes 0 to 20, so both tables need at least 21 elements. Unfilled slots are
-        ' Nothing and never match a letter.
+        ' Nothing and never match a letter. A letter not found gives 0.
         Dim i As Long
 
         i = 0
@@ -914,7 +919,7 @@ L1:
                 KirjainkerroinLuvuksi = dblValueTable(i)
                 Exit Do
             End If
-            KirjainkerroinLuvuksi = 2
+            KirjainkerroinLuvuksi = 0
             i = i + 1
         Loop Until i > 20
     End Function
@@ -988,10 +993,12 @@ L1:
                 For i = 0 To IniContentsDB.Length - 1
                     sArrayIniDB(iPtr) = "[" & IniContentsDB(i).sSection & "]"
                     iPtr += 1
-                    For j = 0 To UBound(IniContentsDB(i).sValues)
-                        sArrayIniDB(iPtr) = IniContentsDB(i).sValues(j)
-                        iPtr += 1
-                    Next
+                    If isZtests.IsNZ(IniContentsDB(i).sValues) Then
+                        For j = 0 To UBound(IniContentsDB(i).sValues)
+                            sArrayIniDB(iPtr) = IniContentsDB(i).sValues(j)
+                            iPtr += 1
+                        Next
+                    End If
 
                 Next
             End If
@@ -1620,7 +1627,8 @@ L0:
             End With
 
             ' paDBconn is replaced only after Open succeeds, so a failed attempt leaves the
-            ' previous connection in place.
+            ' previous connection in place. An open previous connection is closed first.
+            If paDBconn IsNot Nothing AndAlso Len(paDBconn.ConnectionString) > 0 Then paDBconn.Close()
             paDBconn = cnn
             cnn = Nothing
             SetDBConn = True
@@ -1711,14 +1719,15 @@ L0:
                             If .Columns.Count = 0 Then
                                 If iWidths(0) = 0 Then
                                     .Columns.Add(sTitles(0), iWidth)
-                                    .Columns.Add(sTitles(0), iWidth)
+                                    .Columns.Add(sTitles(1), iWidth)
                                 Else
                                     .Columns.Add(sTitles(0), CInt(iWitdth1 / 100 * iWidths(0)))
                                     .Columns.Add(sTitles(1), CInt(iWitdth1 / 100 * iWidths(1)))
                                 End If
                             ElseIf .Columns.Count = 1 Then
-                                .Columns.Add(sTitles(0), iWidth)
-                            ElseIf .Columns.Count = 2 Then
+                                .Columns.Add(sTitles(1), iWidth)
+                            End If
+                            If .Columns.Count = 2 Then
                                 If iWidths(0) = 0 Then
                                     .Columns.Add(sTitles(2), iWidth)
                                 Else
@@ -1930,9 +1939,9 @@ fail:
             PickPrimaryFieldNumber = blFound
 
             With rs
-                .Open("select * from Audio", paDBconn, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockReadOnly)
+                .Open(sQparts, paDBconn, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockReadOnly)
 
-                i = rs.RecordCount
+                i = 0
                 For Each fld In rs.Fields
                     If fld.Name = sIDPrimaryKey Then
                         IDpointer = i
