@@ -1012,14 +1012,18 @@ Public Class FrmMain
             sTblsToShow = sTbls
             Dim sShowHeader() As String = {"Table name", "Comps", "KeyID"}
             Label6.Text = ""
-            ShowInListView(lstTables, sTbls, sShowHeader, 3, iWidths3col)
+            If bIncludeType Then
+                ShowInListView(lstTables, sTbls, sShowHeader, 3, iWidths3col)
+            Else
+                ShowInListView(lstTables, sTbls, sShowHeader, 2, iWidths2col)
+            End If
             If bNoPrimaryKey Then
                 ShowMessage()
             End If
         End If
     End Sub
     ''' <summary>
-    ''' Collects the names of tables with an empty s3. When there are none, the array ends up empty.
+    ''' Collects the names of tables with an empty or "No Key" s3. When there are none, the array ends up empty.
     ''' </summary>
     Private Sub ShowMessage()
         Dim i As Integer
@@ -1027,7 +1031,7 @@ Public Class FrmMain
         Dim sCand() As String
         ReDim sCand(UBound(sTblsToShow))
         For i = 0 To UBound(sTblsToShow)
-            If Len(sTblsToShow(i).s3) = 0 Then
+            If Len(sTblsToShow(i).s3) = 0 Or sTblsToShow(i).s3 = "No Key" Then
                 sCand(iCnt) = sTblsToShow(i).s1
                 iCnt = iCnt + 1
             End If
@@ -1126,7 +1130,7 @@ Public Class FrmMain
             PickIDfldNameFrTblsToShow = ""
             For i = 0 To UBound(sTblsToShow)
                 If sTblsToShow(i).s1 = sCand Then
-                    If Len(sTblsToShow(i).s3) > 0 Then
+                    If Len(sTblsToShow(i).s3) > 0 And sTblsToShow(i).s3 <> "No Key" Then
                         Return sTblsToShow(i).s3
                     End If
                     Return "No Primary key"
@@ -1160,6 +1164,7 @@ Public Class FrmMain
                 bSelectingProperties = False
             End If
         Catch ex As Exception
+            bSelectingProperties = False
         End Try
 
     End Sub
@@ -1408,6 +1413,7 @@ Public Class FrmMain
                             Else
                                 sMsg = sTblNm & ": Field '" & sFldNm & "' already exists in table but it is wrong type. Please use another Field name."
                             End If
+                            .Close()
                             Return True
                         End If
                     Next
@@ -1632,7 +1638,7 @@ Public Class FrmMain
         Dim strPath As String
         If Len(txbDB.Text) > 0 Then
             strPath = GetPathFromFilename(txbDB.Text)
-            Process.Start("explorer.exe", String.Format("/n, / e, {0}", strPath))
+            Process.Start("explorer.exe", String.Format("/n,/e,""{0}""", strPath))
         End If
     End Sub
 
@@ -1787,8 +1793,10 @@ Public Class FrmMain
         ' ListView.Clear removes columns as well as rows.
         txbDB.Text = ""
         sIniFilenameDB = ""
-        paDBconn = Nothing
+        If Len(paDBconn.ConnectionString) > 0 Then paDBconn.Close()
+        paDBconn = New ADODB.Connection
         sTblsToShowLocal = Nothing
+        sTblsCatalog = Nothing
         sAttrsTableSpesific = Nothing
         sAttrsVsTables = Nothing
         sCommonAttrs = Nothing

@@ -23,7 +23,10 @@ Public Class MainWindowTests
         frm.chkIncludeType.Checked = True
         Assert.Equal({"Audio|1|No Key", "Capacitor|1|ID", "Resistor|2|ID"}, Texts(frm.lstTables))
         Assert.Equal({"Impedance|adInteger", "ID|KeyID:  adKeyPrimary", "Voltage|adInteger", "Value|adDouble"}, Texts(frm.lstTableSpesificAttributes))
+        Pick(frm.lstTables, "Audio")
+        Assert.Equal("Primary Key: No Primary key", frm.Label6.Text)
         frm.chkIncludeType.Checked = False
+        Assert.Equal({"Audio|1", "Capacitor|1", "Resistor|2"}, Texts(frm.lstTables))
         Assert.Equal({"Part Number", "PKG_TYPE"}, Texts(frm.lstCommon))
         Assert.Equal({"Impedance", "ID", "Voltage", "Value"}, Texts(frm.lstTableSpesificAttributes))
         frm.btnRead.PerformClick()
@@ -239,6 +242,14 @@ Public Class MainWindowTests
         frm.CloseDatabaseToolStripMenuItem.PerformClick()
         Assert.Equal("", frm.txbDB.Text)
         Assert.Equal(0, frm.lstTables.Items.Count + frm.lstCommon.Items.Count + frm.lstTableSpesificAttributes.Items.Count)
+        ' A database typed in after closing is read, into lists that have no columns left.
+        frm.chkIncludeType.Checked = True
+        Assert.Equal(0, frm.lstTables.Items.Count)
+        frm.txbDB.Text = sDb
+        frm.btnRead.PerformClick()
+        Assert.Equal({"Audio|1|No Key", "Capacitor|1|ID", "Resistor|2|ID"}, Texts(frm.lstTables))
+        Assert.Equal({"Table name", "Comps", "KeyID"}, frm.lstTables.Columns.Cast(Of ColumnHeader).Select(Function(c) c.Text))
+        Assert.Empty(Said)
         frm.Close()
         Assert.Equal({"[Unique]", "PKG_TYPE"}, IO.File.ReadAllLines(IO.Path.ChangeExtension(sDb, ".twini")).Where(Function(s) s <> ""))
     End Sub
