@@ -86,6 +86,7 @@ Public Class FrmFindByPartNumber
 
             MsgBox(LngIndexcount & " records found in the index table." & vbCrLf & tcount & " records found in Databook tables.")
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 

@@ -159,6 +159,7 @@ Public Class FrmProjects
             ' Any cell entry clears the load flag.
             bLoad = False
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -218,20 +219,21 @@ Public Class FrmProjects
                     Dim IDproj As Long = .Rows(e.RowIndex).Cells(3).Value
                     Dim sqlstring As String
                     Dim colname As String = .Columns(e.ColumnIndex).Name
-                    Dim vNew As String = .CurrentCell.Value
+                    Dim vNew As String = If(IsDBNull(.CurrentCell.Value), "", .CurrentCell.Value)
                     If Not IsConnOpen(con1) Then con1.Open()
                     ' A column name cannot be a parameter, so it is spliced in brackets.
                     ' Parameters must be added in ? order: the value, then the id.
                     sqlstring = "update tblProjects set [" & colname & "] = ? where IDproj = ?"
                     Dim cmd As New SqliteCommand(sqlstring, con1)
-                    ' A cleared cell is stored as an empty string. Errors are swallowed, so a
-                    ' failed update leaves the grid and the table different.
+                    ' A cleared cell is stored as an empty string. A failed update is shown in
+                    ' a message.
                     cmd.Parameters.AddWithValue("@vNew", If(vNew, ""))
                     cmd.Parameters.AddWithValue("@IDproj", IDproj)
                     cmd.ExecuteNonQuery()
                 End With
             End If
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 End Class

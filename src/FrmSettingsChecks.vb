@@ -138,6 +138,8 @@ Public Class FrmSettingsChecks
 
         Catch ex As Exception
 
+            MsgBox(ex.Message)
+
         End Try
 
     End Sub
@@ -152,7 +154,7 @@ Public Class FrmSettingsChecks
 
             sAttrAr = PickSectionFromINI(IniContentsDB, "Unique")
 
-            If IsNZ(sUnique) Then
+            If IsNZ(sAttrAr) Then
 
                 sUniqueLocally = CheckUnique(sAttrAr)
 
@@ -198,8 +200,8 @@ Public Class FrmSettingsChecks
                     ' One temporary table per globally unique field, named after the field, e.g.
                     ' field "X" gives "~TMPtw_X".
                     sTmpTableNm = "~TMPtw_" & sAppliesTo(j)
-                    ' If a temporary table cannot be created, the whole check stops with no
-                    ' message, and duplicates gathered for earlier fields are not shown.
+                    ' If a temporary table cannot be created, CreateTableTmp shows the error and
+                    ' the whole check stops; duplicates gathered for earlier fields are not shown.
                     If Not CreateTableTmp(sTmpTableNm) Then Exit Sub
 
                     For i = 0 To UBound(sTblsToShow)
@@ -396,7 +398,7 @@ Public Class FrmSettingsChecks
 
             sAttrAr = PickSectionFromINI(IniContentsDB, "Unique")
 
-            If IsNZ(sUnique) Then
+            If IsNZ(sAttrAr) Then
 
                 sDupl = CheckUnique(sAttrAr)
 

@@ -91,6 +91,7 @@ Public Class FrmShowprojects
         ' the WHERE clause.
         If sSearchValue IsNot Nothing Then dataReader.SelectCommand.Parameters.AddWithValue("?", sSearchValue)
         dataReader.Fill(dtblBomCollection)
+        con1.Close()
         With DgvProjectlist
             .RefreshEdit()
             .DataSource = Nothing

@@ -280,6 +280,7 @@ Public Class FrmPartsLoad
                 .Close()
             End With
             ADRs = Nothing
+            con1.Close()
         Catch ex As Exception
             MsgBox(ex.Message & " in sub 'ShowProjectDetails'.")
         End Try
@@ -334,6 +335,7 @@ Public Class FrmPartsLoad
                 Else
                     ProjectExists = False
                 End If
+                .Close()
             End With
             adoRS = Nothing
         Catch ex As Exception

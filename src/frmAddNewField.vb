@@ -89,7 +89,7 @@ Public Class frmAddNewField
                 Case "LongVarWChar"
                     SetSql = "ALTER TABLE [" & sTbl & "] ADD COLUMN [" & sCol & "]" & " MEMO"
                 Case "VarChar"
-                    SetSql = "ALTER TABLE [" & sTbl & "] ADD COLUMN [" & sCol & "]" & " VARCHAR(255)"
+                    SetSql = "ALTER TABLE [" & sTbl & "] ADD COLUMN [" & sCol & "]" & " VARCHAR(" & If(IsNumeric(txbCharCount.Text), CInt(txbCharCount.Text), 255) & ")"
                 Case "Date"
                     SetSql = "ALTER TABLE [" & sTbl & "] ADD COLUMN [" & sCol & "]" & " DATE"
                 Case "DateTime"

@@ -2,7 +2,7 @@
 ' it was asked to open and lists its files.
 Module Explorer
     Sub Main(ByVal args() As String)
-        ' The folder is the last of the comma-separated switches, as in "/n, /e, folder".
+        ' The folder is the last of the comma-separated switches, as in "/n,/e,folder".
         Dim sSwitches() As String = Split(Join(args, " "), ",")
         Dim sFolder As String = Trim(sSwitches(UBound(sSwitches)))
         Console.WriteLine("explorer: " & sFolder)
