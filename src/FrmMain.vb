@@ -1023,7 +1023,7 @@ Public Class FrmMain
         End If
     End Sub
     ''' <summary>
-    ''' Collects the names of tables with an empty or "No Key" s3. When there are none, the array ends up empty.
+    ''' Collects the names of tables with an empty s3. When there are none, the array ends up empty.
     ''' </summary>
     Private Sub ShowMessage()
         Dim i As Integer
@@ -1031,7 +1031,7 @@ Public Class FrmMain
         Dim sCand() As String
         ReDim sCand(UBound(sTblsToShow))
         For i = 0 To UBound(sTblsToShow)
-            If Len(sTblsToShow(i).s3) = 0 Or sTblsToShow(i).s3 = "No Key" Then
+            If Len(sTblsToShow(i).s3) = 0 Then
                 sCand(iCnt) = sTblsToShow(i).s1
                 iCnt = iCnt + 1
             End If
