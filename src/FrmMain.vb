@@ -285,13 +285,16 @@ Public Class FrmMain
         Dim sTbls() As S3CArr = Nothing
         Dim bIncludeType As Boolean = chkIncludeType.Checked
         ' Reconnects when the open connection does not name the selected file, or when the
-        ' selected file differs from strDBFilename. A failed connect leaves the current lists
-        ' untouched.
+        ' selected file differs from strDBFilename or none is open after Close Database; such a
+        ' file becomes strDBFilename with its own rules, as with Browse. A failed connect leaves
+        ' the current lists untouched.
         If InStr(paDBconn.ConnectionString, sSelectedDB) = 0 Then
             If Not SetDBConn(sSelectedDB) Then Exit Sub
         End If
-        If sSelectedDB <> strDBFilename Then
+        If sSelectedDB <> strDBFilename Or Len(sIniFilenameDB) = 0 Then
             If Not SetDBConn(sSelectedDB) Then Exit Sub
+            strDBFilename = sSelectedDB
+            ReadIniDB()
         End If
         ' All derived arrays and the attribute counter are reset before the rebuild, because the
         ' collecting and splitting steps only append.
@@ -692,13 +695,19 @@ Public Class FrmMain
             Label1.Text = "Current DB"
             btnRead.Enabled = True
             SetDBConn(strDBFilename)
-            sIniFilenameDB = StripExtensionFrFilename(strDBFilename) & ".twini"
-            IniContentsDB = Nothing
-            ReadFrIni(sIniFilenameDB, IniContentsDB)
-            sIgnoredTables = PickValuesBySectionFrInidata(IniContentsDB, IniSections.IgnoredTables.ToString)
-            ShowInIgnoredTables(sIgnoredTables)
+            ReadIniDB()
             ReadData()
         End If
+    End Sub
+    ''' <summary>
+    ''' Reads the rules file of strDBFilename and shows its ignored tables.
+    ''' </summary>
+    Private Sub ReadIniDB()
+        sIniFilenameDB = StripExtensionFrFilename(strDBFilename) & ".twini"
+        IniContentsDB = Nothing
+        ReadFrIni(sIniFilenameDB, IniContentsDB)
+        sIgnoredTables = PickValuesBySectionFrInidata(IniContentsDB, IniSections.IgnoredTables.ToString)
+        ShowInIgnoredTables(sIgnoredTables)
     End Sub
     Private Sub FrmMain_Resize(sender As Object, e As EventArgs) Handles Me.Resize
         ResizeMe()

@@ -66,6 +66,16 @@ Public Class MainWindowTests
         Assert.Equal({"Capacitor|1", "Resistor|2"}, Texts(frm.lstTables))
         Assert.Equal({"Audio"}, frm.lsbIgnoredTables.Items.Cast(Of String))
         Assert.Equal(UniqueColor, frm.lstCommon.Items(2).BackColor)
+        ' A path typed in the box is opened with its own rules too, but not saved as default.
+        frm.txbDB.Text = sOther
+        frm.btnRead.PerformClick()
+        Assert.Equal(0, frm.lsbIgnoredTables.Items.Count)
+        Pick(frm.lstTables, "Capacitor")
+        frm.AddToIgnoredTablesToolStripMenuItem.PerformClick()
+        Assert.Equal({"Audio|1", "Resistor|2"}, Texts(frm.lstTables))
+        Assert.Equal({"[IgnoredTables]", "Capacitor"}, IO.File.ReadAllLines(IO.Path.ChangeExtension(sOther, ".twini")).Where(Function(s) s <> ""))
+        Assert.Equal({"[IgnoredTables]", "Audio", "[Unique]", "PKG_TYPE"}, IO.File.ReadAllLines(IO.Path.ChangeExtension(sDb, ".twini")))
+        Assert.Equal(sDb, GetPASetting("DefaultDB"))
     End Sub
 
     <Fact>
@@ -249,8 +259,10 @@ Public Class MainWindowTests
         frm.btnRead.PerformClick()
         Assert.Equal({"Audio|1|No Key", "Capacitor|1|ID", "Resistor|2|ID"}, Texts(frm.lstTables))
         Assert.Equal({"Table name", "Comps", "KeyID"}, frm.lstTables.Columns.Cast(Of ColumnHeader).Select(Function(c) c.Text))
+        Pick(frm.lstTables, "Audio")
+        frm.AddToIgnoredTablesToolStripMenuItem.PerformClick()
         Assert.Empty(Said)
         frm.Close()
-        Assert.Equal({"[Unique]", "PKG_TYPE"}, IO.File.ReadAllLines(IO.Path.ChangeExtension(sDb, ".twini")).Where(Function(s) s <> ""))
+        Assert.Equal({"[Unique]", "PKG_TYPE", "[IgnoredTables]", "Audio"}, IO.File.ReadAllLines(IO.Path.ChangeExtension(sDb, ".twini")).Where(Function(s) s <> ""))
     End Sub
 End Class
