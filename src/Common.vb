@@ -1053,7 +1053,7 @@ L1:
         Dim i As Integer
 
         Try
-            Dim allowLevel, objFS, ffile, ccode
+            Dim objFS, ffile
             ReadFileToArray = False
             If Not FileOrFolderExists(sFilenm) Then
                 Exit Function
@@ -1086,7 +1086,7 @@ L1:
 
     ' INITIALIZE and update inidata and struct
     Public Function ReadFrIni(ByRef sIniFnmToRead As String, ByRef IniData() As Stc.Inifile) As Boolean
-        Dim allowLevel, objFS, ffile, ccode
+        Dim objFS, ffile
         ' Holds at most 501 non-blank lines. A longer file overflows into the Catch, which returns
         ' False.
         Dim sSectionsArr(500) As String, lngSectionPtr As Integer, lngCandPtr As Integer
@@ -1424,7 +1424,6 @@ L0:
     Public Function GetFieldNames(ByRef sTblNm As String, ByRef sIDFldNm As String) As Stc.TableField()
 
         Dim db As ADOX.Catalog = New ADOX.Catalog,
-            tbl As Table,
             coll As ADOX.Columns,
             col As New ADOX.Column,
             iColcnt As Integer,
@@ -1474,7 +1473,7 @@ L0:
 
     End Function
     Public Function GetRecordCount(sCand) As Long
-        Dim iCount As Long, rs As Recordset = New Recordset
+        Dim rs As Recordset = New Recordset
 
         Try
             GetRecordCount = 0L
@@ -1519,7 +1518,7 @@ L0:
     End Function
     Public Function GetTablesCatalog() As Stc.S3CArr()
         Dim connx As ADODB.Connection = New Connection, db As Catalog = New Catalog, tblAll As Table, s3Tbls() As Stc.S3CArr,
-            idx As Integer, sTblNm, s As String, colField As Column, sIDfield As String,
+            idx As Integer, sTblNm As String, colField As Column, sIDfield As String,
             Index As ADOX.Index = New ADOX.Index, col2 As Column = New Column
 
         Try
@@ -1964,7 +1963,7 @@ fail:
         ' Browse file to save to
         Try
 
-            Dim strAppkok As String, dlgComman As System.Windows.Forms.SaveFileDialog,
+            Dim dlgComman As System.Windows.Forms.SaveFileDialog,
                 result As DialogResult
             dlgComman = New SaveFileDialog
             dlgComman.OverwritePrompt = True
@@ -2017,7 +2016,7 @@ L0:
     ' Layout handling --------------------------------------------------------------------------------------------------
     Public Function CheckEmpty(ByRef sAttrsToCheck() As String, ByRef sTableNm As String) As Integer
         ' Checks empty values in  Tables
-        Dim sQ As String, i As Integer, RS As Recordset
+        Dim i As Integer, RS As Recordset
 
         Try
             RS = New Recordset
@@ -2047,7 +2046,6 @@ L0:
 
             Dim i As Integer, j As Integer, blse As Boolean
             Dim rset As Recordset = New Recordset, sAux As String, sCand As String
-            Dim sArr(,) As String
 
             Dim sA() As String = Nothing
 

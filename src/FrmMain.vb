@@ -77,7 +77,6 @@ Public Class FrmMain
                 If ReadFrIni(sIniFilenameDB, IniContentsDB) Then
 
                     For i = 0 To UBound(IniContentsDB)
-                        Dim sIniSectionIgnores As String = IniSections.IgnoredTables.ToString
                         ' Only the IgnoredTables section is read here. Unique rules are applied
                         ' later by ReadData.
                         If IniContentsDB(i).sSection = IniSections.IgnoredTables.ToString Then
@@ -247,7 +246,6 @@ Public Class FrmMain
     Private Sub CollectAttrsVsTable()
         Dim i As Integer
         Dim j As Integer
-        Dim sTmp() As String
         Dim sUniqueArr() As String
         Dim sUniqueGlobalArr() As String
         Dim iCnt As Long
@@ -281,7 +279,7 @@ Public Class FrmMain
     End Sub
 
     Public Sub ReadData()
-        Dim sSelectedDB As String = txbDB.Text.ToString
+        Dim sSelectedDB As String = txbDB.Text
         Dim sTbls() As S3CArr = Nothing
         Dim bIncludeType As Boolean = chkIncludeType.Checked
         ' Reconnects when the open connection does not name the selected file, or when the
@@ -450,7 +448,6 @@ Public Class FrmMain
     Public Function PickTablesToShow(ByVal sTbls() As S3CArr,
                                    ByVal bIncludetype As Boolean) As S3CArr()
         Try
-            Dim iCnt As Integer
             Dim i As Integer
             Dim sRes() As S3CArr
             Dim iAdded As Integer
@@ -529,7 +526,6 @@ Public Class FrmMain
     ''' </summary>
     Private Sub PickNotIgnored(ByRef sIgnoredTables() As String)
         Dim i As Integer
-        Dim ii As Integer
         Dim iNot As Integer
         Dim iIgn As Integer
         Try
@@ -1407,7 +1403,6 @@ Public Class FrmMain
     Public Function IsFieldInTable(ByRef sTblNm As String, ByRef sFldNm As String, ByRef sMsg As String) As Boolean
         Dim rs As ADODB.Recordset = New ADODB.Recordset
         Dim i As Integer
-        Dim iiMsg As Integer
         Dim sTypeName As String
         Try
             IsFieldInTable = False
