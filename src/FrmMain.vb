@@ -285,7 +285,9 @@ Public Class FrmMain
         ' Reconnects when the open connection does not name the selected file, or when the
         ' selected file differs from strDBFilename or none is open after Close Database; such a
         ' file becomes strDBFilename with its own rules, as with Browse. A failed connect leaves
-        ' the current lists untouched.
+        ' the current lists untouched. SetDBConn needs strDBFilename, so with none defined yet,
+        ' as after a start with ForgetDB, the selected file is taken first.
+        If Len(strDBFilename) = 0 Then strDBFilename = sSelectedDB
         If InStr(paDBconn.ConnectionString, sSelectedDB) = 0 Then
             If Not SetDBConn(sSelectedDB) Then Exit Sub
         End If

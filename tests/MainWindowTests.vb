@@ -264,5 +264,18 @@ Public Class MainWindowTests
         Assert.Empty(Said)
         frm.Close()
         Assert.Equal({"[Unique]", "PKG_TYPE", "[IgnoredTables]", "Audio"}, IO.File.ReadAllLines(IO.Path.ChangeExtension(sDb, ".twini")).Where(Function(s) s <> ""))
+        ' With Forget previous db set, a new start opens no database; a typed path is then read.
+        SavePASetting("ForgetDB", "True")
+        strDBFilename = Nothing
+        sIniFilenameDB = Nothing
+        paDBconn = New ADODB.Connection
+        frm = Forms.FrmMain
+        frm.Visible = True
+        Assert.Equal("", frm.txbDB.Text)
+        frm.txbDB.Text = sDb
+        frm.btnRead.PerformClick()
+        Assert.Equal({"Capacitor|1", "Resistor|2"}, Texts(frm.lstTables))
+        Assert.Equal({"Audio"}, frm.lsbIgnoredTables.Items.Cast(Of String))
+        Assert.Empty(Said)
     End Sub
 End Class
